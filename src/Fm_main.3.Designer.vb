@@ -1,0 +1,4 @@
+Partial Class Fm_main
+    Inherits System.Windows.Forms.Form
+
+End Class
