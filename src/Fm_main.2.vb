@@ -264,9 +264,10 @@ L0:
         Excel_EX.Excel_act(CSV_F)
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click, Button2.Click, Button9.Click
         Help.Location = New Point(0, 0)
         Help.TopMost = True
+        Help.Show()
     End Sub
 
     Public Sub excel_top()
@@ -455,7 +456,7 @@ L0:
         Select Case exe_code
             Case 201
             Case Else
-                DataGridView1.DataSource = ""
+                DataGridView1.DataSource = Nothing
                 Me.Refresh()
         End Select
 

@@ -260,7 +260,7 @@ L0:     Debug.Print("Error! ")
         If aza.IndexOf("select") = -1 Then
             Exit Sub
         End If
-        DataGridView1.DataSource = ""
+        DataGridView1.DataSource = Nothing
 
         Me.Refresh()
 
@@ -431,6 +431,14 @@ L0:     Debug.Print("Error! ")
             End Try
         End With
 
+    End Sub
+
+    Private Sub Button12_Click(sender As System.Object, e As System.EventArgs) Handles Button12.Click
+        行削除()
+    End Sub
+
+    Private Sub Button14_Click(sender As System.Object, e As System.EventArgs) Handles Button14.Click
+        dg_direct_editex()
     End Sub
 
     Private Sub ToolStripMenuItem3_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem3.Click

@@ -236,6 +236,30 @@ Err_:
 
     End Sub
 
+    Private Sub CB_dgeditok_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CB_dgeditok.CheckedChanged
+
+        FM_inifile.put_iro("CB_dgeditok", CB_dgeditok.Checked)
+        dg_editex()
+
+    End Sub
+
+    ''' <summary>
+    ''' The length of the longest value in that column of the grid; 0 with no rows.
+    ''' </summary>
+    Public Function max_mojisu_get(ByVal col_n As Integer) As Integer
+
+        On Error GoTo Err_
+
+        For Each row As DataGridViewRow In DataGridView1.Rows
+            max_mojisu_get = Math.Max(max_mojisu_get, Len(Convert.ToString(row.Cells(col_n).Value)))
+        Next
+
+        Exit Function
+Err_:
+        Debug.Print("Error! max_mojisu_get")
+
+    End Function
+
     Private Sub CB_column_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CB_column.SelectedIndexChanged
 
         '列幅変更col
@@ -317,6 +341,15 @@ Err_:
     End Sub
 
 
+    Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
+        listbox_put()
+        dbpath_reselect()
+    End Sub
+
+    Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
+        dblist_edit()
+    End Sub
+
     Public Sub dblist_edit()
 
         On Error GoTo Err_
@@ -329,7 +362,7 @@ Err_:
         ' A TopMost form would stay above the editor window; Process.Start does not wait for the
         ' editor to close.
         TopMost = False
-        Call Process.Start("Notepad", My.Application.Info.DirectoryPath & "\SSQLite_db_list.ini")
+        Call Process.Start("Notepad", MAIN.set_path_mas)
 
         Exit Sub
 Err_:
@@ -338,7 +371,7 @@ Err_:
     End Sub
 
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         'ファイル
         System.Diagnostics.Process.Start("excel", MAIN.set_path_mas)
@@ -506,7 +539,7 @@ Err_:
             Call z_M_msgb.Exact_msgc("", "データベースを選択して下さい。", 1, False, False, z_M_msgb.Exact_mbs, 0, "", "", "", z_M_msgb.clpbn, z_M_msgb.clk)
         End If
 
-        DataGridView1.DataSource = ""
+        DataGridView1.DataSource = Nothing
 
         ing = MAIN.coml(LB_com.SelectedIndex, 1)
 
@@ -640,6 +673,16 @@ Err_:
 
     End Function
 
+
+    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
+        If ofdTest.ShowDialog() = DialogResult.OK Then
+            txtTest.Text = ofdTest.FileName
+        End If
+    End Sub
+
+    Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button16.Click
+        M_db_vup.column_add(txtTest.Text)
+    End Sub
 
     Private Sub B_dbmake_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 

@@ -254,6 +254,29 @@ ErrorHandler:
         Debug.Print("Error! ")
     End Sub
 
+    ''' <summary>
+    ''' Turns the count red when the database file was written after the date shown; db_inf_get
+    ''' clears the flag.
+    ''' </summary>
+    Private Sub T_date_Tick(sender As Object, e As EventArgs) Handles T_date.Tick
+        On Error GoTo ErrorHandler
+
+        If db_now_path = "" Then
+
+            Return
+        End If
+
+        If L_dbdate.Text <> CStr(db_date_get()) Then
+            kensu_furuikamo_f = True
+        End If
+        L_rown.ForeColor = If(kensu_furuikamo_f, Color.Red, SystemColors.ControlText)
+
+        Return
+
+ErrorHandler:
+        Debug.Print("Error! ")
+    End Sub
+
     Private Sub L_searchd_Click(sender As Object, e As EventArgs) Handles L_searchd.Click
 
         ' True keeps the text on the clipboard after the program exits.
@@ -356,6 +379,40 @@ ErrorHandler:
 
         Return
     End Sub
+    Private Sub B_dbfolder_Click(sender As Object, e As EventArgs) Handles B_dbfolder.Click
+        On Error GoTo ErrorHandler
+
+        Process.Start(Path.GetDirectoryName(db_now_path))
+
+        Return
+ErrorHandler:
+        Debug.Print("Error! ")
+    End Sub
+
+    Private Sub B_dbacch_Click(sender As Object, e As EventArgs) Handles B_dbacch.Click
+        ts_stchk(True, False)
+    End Sub
+
+    Private Sub B_dbfit_Click(sender As Object, e As EventArgs) Handles B_dbfit.Click
+        SQL_CMD1(121, "", "", "", "")
+    End Sub
+
+    Private Sub B_password_a_Click(sender As Object, e As EventArgs) Handles B_password_a.Click
+        pass_enc(True)
+    End Sub
+
+    Private Sub B_password_p_Click(sender As Object, e As EventArgs) Handles B_password_p.Click
+        pass_enc(False)
+    End Sub
+
+    Private Sub GroupBox5_Enter(sender As Object, e As EventArgs) Handles GroupBox5.Enter
+
+    End Sub
+
+    Private Sub Label11_Click(sender As Object, e As EventArgs) Handles Label11.Click
+
+    End Sub
+
     Private Sub B_backup_Click(sender As Object, e As EventArgs) Handles B_backup.Click
 
         On Error GoTo ErrorHandler
@@ -939,6 +996,111 @@ ErrorHandler:
     End Sub
 
     Private Sub LB_serch_SelectedIndexChanged(sender As Object, e As EventArgs) Handles LB_serch.SelectedIndexChanged
+    End Sub
+
+    ''' <summary>
+    ''' Outside search mode, asks to switch to it; False when the user declines.
+    ''' </summary>
+    Function serch_mode_set() As Boolean
+        If RB_serch.Checked = False Then
+
+            Exact_msgc("", "現在、検索モードではありません。" & Environment.NewLine &
+                  "検索モードにしますか？", 2, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
+            If Exact_msg <> 1 Then
+
+                Return False
+            End If
+            RB_serch.Checked = True
+        End If
+        Return True
+    End Function
+
+    Sub kensakuj_ex()
+        On Error GoTo ErrorHandler
+
+        Dim ln As Integer = LB_serch.SelectedIndex
+
+        If ln = -1 Or Not serch_mode_set() Then
+
+            Return
+        End If
+
+        LB_serchn = ln
+
+        Me.TopMost = False
+
+        ' F_serch_int stores the pick and saves it under the key path_0_row.
+        d_serch(ln)
+        Return
+ErrorHandler:
+        Debug.Print("Error! ")
+    End Sub
+
+    Private Sub LB_serch_d2_KeyDown(sender As Object, e As KeyEventArgs) Handles LB_serch_d2.KeyDown
+        On Error GoTo ErrorHandler
+
+        If e.KeyCode = Keys.Enter Then
+            atai2_ex()
+        End If
+        Return
+ErrorHandler:
+        Debug.Print("Error! ")
+    End Sub
+
+    Private Sub LB_serch_d2_MouseClick(sender As Object, e As MouseEventArgs) Handles LB_serch_d2.MouseClick
+        atai2_ex()
+    End Sub
+
+    Private Sub LB_serch_d2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles LB_serch_d2.SelectedIndexChanged
+    End Sub
+
+    Private Sub LB_col_SelectedIndexChanged(sender As Object, e As EventArgs) Handles LB_col.SelectedIndexChanged
+    End Sub
+
+    Sub atai2_ex()
+        On Error GoTo ErrorHandler
+
+        Dim ln As Integer = LB_serch_d2.SelectedIndex
+
+        If ln = -1 Or Not serch_mode_set() Then
+
+            Return
+        End If
+
+        LB_serch_d2n = ln
+
+        If LB_serch.Items(ln) = " " Then
+
+            Exact_msgc("", "条件を先に入力して下さい。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
+
+            Return
+
+        End If
+
+        Me.TopMost = False
+
+        ' Saved per database and row under the key path_2_row, which get_serch_inid2 reads back.
+        FM_inifile.put_sql_serch(db_now_path & "_2_" & CStr(ln), d_serch_d2(ln, LB_serch.Items(ln)))
+        Return
+ErrorHandler:
+        Debug.Print("Error! ")
+    End Sub
+
+    Private Sub B_serch_acl_Click(sender As Object, e As EventArgs) Handles B_serch_acl.Click
+        On Error GoTo ErrorHandler
+
+        LB_serch_clear()
+        For i As Integer = 0 To max_columns
+            FM_inifile.put_sql_serch(db_now_path & "_0_" & i, "")
+            FM_inifile.put_sql_serch(db_now_path & "_1_" & i, "")
+            FM_inifile.put_sql_serch(db_now_path & "_2_" & i, "")
+        Next
+        colom_lbsput()
+        colom_lbsput_d1()
+        colom_lbsput_d2()
+        Return
+ErrorHandler:
+        Debug.Print("Error! ")
     End Sub
 
 #End Region

@@ -96,6 +96,7 @@ Partial Public Class Fm_main
 
     DataGridView1.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableAlwaysIncludeHeaderText
 
+    menu_path = Application.StartupPath & "\menu.dat"
     暗号化.DecryptFile(menu_path, "dammy", "CHANGEME")
 
 
@@ -321,6 +322,30 @@ ErrorHandler:
   End Sub
 
 
+  Private Sub Button6_Click(sender As System.Object, e As System.EventArgs) Handles Button6.Click
+    Call main_exe(True)
+  End Sub
+
+  Private Sub B_searchw_Click(sender As System.Object, e As System.EventArgs) Handles B_searchw.Click
+    F_ac_main.Show()
+    T_F_ac_main.Enabled = True
+    T_F_ac_main_f.Stop()
+    T_F_ac_main_f.Start()
+  End Sub
+
+  ''' <summary>
+  ''' Keeps the search word for the next start.
+  ''' </summary>
+  Private Sub T_serch_b_Tick(sender As Object, e As System.EventArgs) Handles T_serch_b.Tick
+    On Error GoTo ErrorHandler
+
+    If B_searchw.Text <> read_serchw() Then wri_serchw(B_searchw.Text)
+
+    Exit Sub
+ErrorHandler:
+    Debug.Print("Error! T_serch_b_Tick")
+  End Sub
+
   Public Sub serch_start()
     On Error GoTo ErrorHandler
 
@@ -357,7 +382,7 @@ ErrorHandler:
     Button4.Text = "★検索中★"
 
     ''データグリッド内容削除
-    DataGridView1.DataSource = ""
+    DataGridView1.DataSource = Nothing
     Me.Refresh()
     Call DataGridView_put_sql("select * from TABLE1 where" & sjyoken_make())
 

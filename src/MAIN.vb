@@ -1546,7 +1546,7 @@ L0:
         Next icnt
 
         If LB_colxn <> Nothing Then
-            LB_colx().SelectedIndex = LB_colxn
+            Fm_main.LB_colx.SelectedIndex = LB_colxn
         End If
 
         Exit Sub

@@ -1,0 +1,64 @@
+''' <summary>The start, the database list, creation and count, and the program's own dialogs.</summary>
+Public Class StartTests
+
+    <Fact>
+    Public Sub Start_shows_title_list_and_creates_the_chosen_database()
+        UI.Run(Sub()
+                   UI.Start()
+                   Assert.Equal("SimpleSQLite Ver.  1.0.0.0", Fm.Text)
+                   Assert.StartsWith("【test ", CStr(Fm.LB_com.Items(0)))
+                   Assert.Equal(DbPath, coml(0, 1))
+                   Assert.True(IO.File.Exists(IO.Path.Combine(Dir, "sys", "Exact_AComp_jb1000.ini")))
+                   Assert.Equal(DbPath, db_now_path)
+                   Assert.Equal(100, col_name.Count(Function(c) c <> ""))
+                   Assert.Equal("0", Fm.L_rown.Text)
+                   Insert({"a"}, {"b"})
+                   Assert.Equal(2, RowCount())
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Message_window_answers_with_the_button_pressed()
+        UI.Run(Sub()
+                   Dim pressed As Integer
+                   Dim clicked As Boolean
+                   UI.Answer("追加")
+                   Exact_msgc("", "mode?", 3, False, False, True, 0, "編集", "追加", "キャンセル", pressed, clicked)
+                   Assert.Equal(2, pressed)
+                   Assert.Equal(2, Exact_msg)
+                   Assert.True(Eb_cb1_r)
+                   Assert.True(clicked)
+                   UI.Answer("OK")
+                   Exact_msgc("", "two", 2, False, False, True, 0, "", "", "", clpbn, clk)
+                   Assert.Equal(1, clpbn)
+                   Assert.False(Eb_cb1_r)
+                   Assert.Equal({"mode?", "two"}, UI.Seen)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Input_window_returns_text_or_cancels()
+        UI.Run(Sub()
+                   Dim cancelled As Boolean
+                   UI.Answer("=new", "OK")
+                   Assert.Equal("new", exact_inputbox("name?", "old", 1, cancelled))
+                   Assert.False(cancelled)
+                   UI.Answer("キャンセル")
+                   Assert.Equal("", exact_inputbox("name?", "old", 2, cancelled))
+                   Assert.True(cancelled)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Ini_settings_round_trip_with_default()
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".ini")
+        Assert.Equal("dflt", FM_inifile.GetIni("sql", "k", "dflt", file))
+        FM_inifile.PutIni("sql", "k", "値1", file)
+        FM_inifile.PutIni("other", "k", "x", file)
+        FM_inifile.PutIni("sql", "k", "値2", file)
+        Assert.Equal("値2", FM_inifile.GetIni("SQL", "K", "", file))
+        Assert.Equal("x", FM_inifile.GetIni("other", "k", "", file))
+        Assert.Equal("", FM_inifile.GetIni("sql", "none", "", file))
+    End Sub
+
+End Class
