@@ -41,7 +41,7 @@ catchj:
         gset_tmp = INI_D(11)
         mnom_ch = True
         Me.Button3.BackColor = System.Drawing.Color.Green
-        CheckBox3.Checked = INI_D(10)
+        CheckBox8.Checked = INI_D(10)
 
         If INI_D(0) Then
 

@@ -24,16 +24,27 @@ Public Class F_ac_main
     Private Sub F_ac_main_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         On Error GoTo L0
         ini_p()
-        ' 入力履歴データを固定: only the list's words can be chosen.
-        If CBool(INI_D(3)) Then CB_AC.DropDownStyle = ComboBoxStyle.DropDownList
         CB_AC.Text = Fm_main.B_searchw.Text
+        Exit Sub
+L0:
+        Debug.Print("Error! F_ac_main_Load")
+    End Sub
+
+    ''' <summary>
+    ''' Applies the saved settings each time the window shows, also after 環境設定 closes.
+    ''' </summary>
+    Private Sub F_ac_main_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
+        On Error GoTo L0
+        If Not Visible Then Exit Sub
+        ' 入力履歴データを固定: only the list's words can be chosen.
+        CB_AC.DropDownStyle = If(CBool(INI_D(3)), ComboBoxStyle.DropDownList, ComboBoxStyle.DropDown)
         BT_OK.Text = INI_D(9)
-        If CBool(INI_D(10)) Then BT_OK.BackColor = Color.Orange
+        BT_OK.BackColor = If(CBool(INI_D(10)), Color.Orange, SystemColors.Control)
         ' 履歴数: how many history words the drop-down shows at once.
         CB_AC.MaxDropDownItems = CInt(INI_D(11))
         Exit Sub
 L0:
-        Debug.Print("Error! F_ac_main_Load")
+        Debug.Print("Error! F_ac_main_VisibleChanged")
     End Sub
 
     Private Sub CB_AC_KeyDown(sender As Object, e As KeyEventArgs) Handles CB_AC.KeyDown

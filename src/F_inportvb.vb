@@ -104,7 +104,7 @@ err_:
         ' read only
         'fieald Windows (Shift_JIS)
         Dim e As System.Text.Encoding
-        e = System.Text.Encoding.Default
+        e = System.Text.Encoding.GetEncoding(932)
         Dim sr As New System.IO.StreamReader(fs, e)
         fdata = sr.ReadToEnd()
         sr.Close()

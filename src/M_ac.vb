@@ -61,7 +61,7 @@ ER:
 
             Dim sr As IO.StreamReader
             Dim i As Integer
-            sr = New IO.StreamReader(RIREKI_TF, System.Text.Encoding.Default)
+            sr = New IO.StreamReader(RIREKI_TF, System.Text.Encoding.GetEncoding(932))
             For i = CInt(INI_D(1) - 1) To 0 Step -1
                 ' Past the end of a short file ReadLine gives Nothing, which compares equal to ""
                 ' in later checks.
@@ -106,8 +106,7 @@ ER:
 
         Dim sw As IO.StreamWriter
         Dim i As Integer
-        ' Written as code page 932 but read with Encoding.Default, so the text only round-trips
-        ' where the system ANSI code page is 932.
+        ' Written as code page 932, as RIREKI_READ reads it.
         sw = New IO.StreamWriter(RIREKI_TF, True, System.Text.Encoding.GetEncoding(932))
         For i = CInt(INI_D(1) - 1) To 0 Step -1
             sw.WriteLine(RIREKI_D(i))
@@ -248,7 +247,7 @@ ER:
         iniFile = sys_path_ac & "\Exact_AComp" & gr_n & ".ini"
         If IO.File.Exists(iniFile) = True Then
 
-            sr = New IO.StreamReader(iniFile, System.Text.Encoding.Default)
+            sr = New IO.StreamReader(iniFile, System.Text.Encoding.GetEncoding(932))
             For i = 0 To 20
                 INI_D(i) = sr.ReadLine
             Next

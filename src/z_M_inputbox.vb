@@ -14,8 +14,6 @@ Module z_M_inputbox
             f.TopMost = True
             f.MinimizeBox = False
             f.MaximizeBox = False
-            f.AutoSize = True
-            f.AutoSizeMode = AutoSizeMode.GrowAndShrink
 
             Dim l As New Label
             l.AutoSize = True
@@ -42,6 +40,7 @@ Module z_M_inputbox
             cancel.Location = New Point(ok.Right + 8, tb.Bottom + 8)
             f.Controls.Add(cancel)
 
+            f.ClientSize = New Size(Math.Max(l.Right, tb.Right) + 12, ok.Bottom + 12)
             f.AcceptButton = ok
             f.CancelButton = cancel
             If f.ShowDialog() = DialogResult.OK Then

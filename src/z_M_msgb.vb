@@ -21,8 +21,6 @@ Module z_M_msgb
             f.FormBorderStyle = FormBorderStyle.FixedDialog
             f.StartPosition = FormStartPosition.CenterScreen
             f.TopMost = True
-            f.AutoSize = True
-            f.AutoSizeMode = AutoSizeMode.GrowAndShrink
             f.BackColor = Color.Yellow
 
             Dim l As New Label
@@ -56,6 +54,7 @@ Module z_M_msgb
                 End If
                 bar.Controls.Add(b)
             Next
+            f.ClientSize = New Size(Math.Max(l.PreferredSize.Width, bar.PreferredSize.Width + 24), bar.Bottom + 12)
             f.ShowDialog()
         End Using
 

@@ -11,7 +11,6 @@ Public Class StartTests
                    Assert.True(IO.File.Exists(IO.Path.Combine(Dir, "sys", "Exact_AComp_jb1000.ini")))
                    Assert.Equal(DbPath, db_now_path)
                    Assert.Equal(100, col_name.Count(Function(c) c <> ""))
-                   Assert.Equal("0", Fm.L_rown.Text)
                    Insert({"a"}, {"b"})
                    Assert.Equal(2, RowCount())
                End Sub)

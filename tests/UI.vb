@@ -129,7 +129,17 @@ Public Module UI
     ''' window shown, then that database chosen with 選択実行, which creates it.
     ''' </summary>
     Public Sub Start()
-        If started Then Return
+        If started Then
+            ' Back to the started program: an empty table, default word settings, no other window.
+            For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot Fm AndAlso x IsNot host).ToList()
+                f.Close()
+            Next
+            IO.File.Delete(IO.Path.Combine(sys_path_ac, "Exact_AComp" & gr_n & ".ini"))
+            INI_DEF()
+            Fm.CB_eq.Checked = False
+            M_DataAdapter.sqlc_ex("DELETE FROM TABLE1")
+            Return
+        End If
         started = True
         For Each d In {"sys", "csv", "tmp"}
             If IO.Directory.Exists(IO.Path.Combine(Dir, d)) Then IO.Directory.Delete(IO.Path.Combine(Dir, d), True)
