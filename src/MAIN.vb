@@ -1571,7 +1571,7 @@ L0:
         kigou(8) = ")"
         kigou(9) = "*"
         kigou(10) = "+"
-        kigou(11) = ""
+        kigou(11) = ","
         kigou(12) = "-"
         kigou(13) = "."
         kigou(14) = "/"

@@ -168,20 +168,31 @@ Public Module UI
         Return n
     End Function
 
-    ''' <summary>Writes rows straight into TABLE1 (SSID, then FD001 onwards).</summary>
+    ''' <summary>Writes rows straight into TABLE1, as another client would: values for columns 1 onwards.</summary>
     Public Sub Insert(ParamArray rows()() As String)
+        For Each r In rows
+            Sql("INSERT INTO TABLE1 VALUES(NULL" & String.Concat(Enumerable.Range(1, 99).Select(Function(i) ",@p" & i)) & ")",
+                Enumerable.Range(1, 99).Select(Function(i) If(i <= r.Length, CObj(r(i - 1)), DBNull.Value)).ToArray())
+        Next
+    End Sub
+
+    ''' <summary>Runs SQL straight on the database (@p1, @p2... take the values) and returns the first column of its rows.</summary>
+    Public Function Sql(text As String, ParamArray values() As Object) As List(Of String)
+        Dim result As New List(Of String)
         Using cn As New System.Data.SQLite.SQLiteConnection("Data Source=" & db_now_path)
             cn.Open()
-            For Each r In rows
-                Using cmd = cn.CreateCommand()
-                    cmd.CommandText = "INSERT INTO TABLE1(" & String.Join(",", Enumerable.Range(1, r.Length).Select(Function(i) "FD" & i.ToString("000"))) &
-                        ") VALUES(" & String.Join(",", Enumerable.Range(1, r.Length).Select(Function(i) "@p" & i)) & ")"
-                    For i = 1 To r.Length
-                        cmd.Parameters.AddWithValue("@p" & i, r(i - 1))
-                    Next
-                    cmd.ExecuteNonQuery()
+            Using cmd = cn.CreateCommand()
+                cmd.CommandText = text
+                For i = 1 To values.Length
+                    cmd.Parameters.AddWithValue("@p" & i, values(i - 1))
+                Next
+                Using r = cmd.ExecuteReader()
+                    While r.Read()
+                        result.Add(Convert.ToString(r(0)))
+                    End While
                 End Using
-            Next
+            End Using
         End Using
-    End Sub
+        Return result
+    End Function
 End Module
