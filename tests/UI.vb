@@ -1,4 +1,3 @@
-Imports System.Runtime.ExceptionServices
 Imports System.Threading
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -47,7 +46,7 @@ Public Module UI
                             err = ex
                         End Try
                     End Sub)
-        If err IsNot Nothing Then ExceptionDispatchInfo.Capture(err).Throw()
+        If err IsNot Nothing Then Throw New Exception(err.Message & vbLf & "Dialogs: " & String.Join(" / ", Seen) & vbLf & "Unexpected: " & String.Join(" / ", Unexpected), err)
     End Sub
 
     ''' <summary>
@@ -137,6 +136,8 @@ Public Module UI
             IO.File.Delete(IO.Path.Combine(sys_path_ac, "Exact_AComp" & gr_n & ".ini"))
             INI_DEF()
             Fm.CB_eq.Checked = False
+            Fm.TabControl1.SelectedIndex = 0
+            col_dread()
             M_DataAdapter.sqlc_ex("DELETE FROM TABLE1")
             Return
         End If
@@ -155,10 +156,12 @@ Public Module UI
         ' No database is chosen yet: the start says so twice (Load, then Shown).
         Answer("OK", "OK")
         Fm.Show()
-        WaitUntil(Function() fm_main_if)
+        Pump(1)
         Fm.LB_com.SelectedIndex = 0
         Answer("OK", "OK", "OK", "OK")
         Fm.B_path_set.PerformClick()
+        ' As at the next start, with the database chosen.
+        Fm.reload()
     End Sub
 
     ''' <summary>Rows of TABLE1 as the program counts them.</summary>
