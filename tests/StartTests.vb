@@ -17,6 +17,30 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub List_is_read_again_edited_and_help_opens()
+        UI.Run(Sub()
+                   UI.Start()
+                   Dim list = IO.Path.Combine(Dir, "db_list.csv")
+                   Dim kept = IO.File.ReadAllText(list)
+                   IO.File.WriteAllText(list, kept & "テスト," & New String("x"c, 60) & vbCrLf)
+                   Fm.Button10.PerformClick()
+                   Assert.Equal(2, Fm.LB_com.Items.Count)
+                   Assert.Equal(0, Fm.LB_com.SelectedIndex)
+                   ' Names and paths are cut or padded to 20 and 50 Shift_JIS bytes.
+                   Assert.Equal("【テスト" & Space(14) & "】【" & New String("x"c, 50) & "】", Fm.LB_com.Items(1))
+                   IO.File.WriteAllText(list, kept)
+                   Fm.Button10.PerformClick()
+
+                   Answer("OK")
+                   Fm.Button11.PerformClick()
+                   Assert.StartsWith("データベースのパスリストを編集します。", UI.Seen.Single())
+
+                   Fm.Button9.PerformClick()
+                   Assert.True(Application.OpenForms.OfType(Of SimpleSQLite.Help).Single().Visible)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Message_window_answers_with_the_button_pressed()
         UI.Run(Sub()
                    Dim pressed As Integer
