@@ -1020,7 +1020,7 @@ ErrorHandler:
 
         Dim ln As Integer = LB_serch.SelectedIndex
 
-        If ln = -1 Or Not serch_mode_set() Then
+        If ln = -1 OrElse Not serch_mode_set() Then
 
             Return
         End If
@@ -1062,7 +1062,7 @@ ErrorHandler:
 
         Dim ln As Integer = LB_serch_d2.SelectedIndex
 
-        If ln = -1 Or Not serch_mode_set() Then
+        If ln = -1 OrElse Not serch_mode_set() Then
 
             Return
         End If
