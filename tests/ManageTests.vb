@@ -84,6 +84,25 @@ Public Class ManageTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Dropped_path_lands_in_the_chosen_value()
+        UI.Run(Sub()
+                   Open()
+                   Fm.RB_serch.Checked = False
+                   Fm.RB_col.Checked = False
+                   Answer("OK", "OK")
+                   Fm.RB_dadd.Checked = True
+                   Fm.CB_dolop.Checked = True
+                   Fm.LB_colx.SelectedIndex = 4
+                   Answer("OK")
+                   Dim drop = GetType(Fm_main).GetMethod("B_dorop_DragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                   drop.Invoke(Fm, {Fm.B_dorop, New DragEventArgs(New DataObject(DataFormats.FileDrop, {"/tmp/a folder"}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+                   Fm.CB_dolop.Checked = False
+                   Assert.Equal("/tmp/a folder", LB_colxd(4))
+                   Assert.Equal("/tmp/a folder", Fm.LB_colx.Items(4))
+               End Sub)
+    End Sub
+
     ''' <summary>Chooses an operator for a row through the operator list (F_serch_int).</summary>
     Private Shared Sub Choose(row As Integer, op As String)
         Fm.LB_serch.SelectedIndex = row
