@@ -56,6 +56,15 @@ Public Class StartTests
                    Assert.Equal(1, clpbn)
                    Assert.False(Eb_cb1_r)
                    Assert.Equal({"mode?", "two"}, UI.Seen)
+
+                   ' Click-less (mbs False): the pointer entering a button answers.
+                   UI.Answer("~キャンセル")
+                   Exact_msgc("", "hover", 2, False, False, False, 0, "", "", "", clpbn, clk)
+                   Assert.Equal(2, clpbn)
+                   ' With mbs True, entering does not answer; the click does.
+                   UI.Answer("~キャンセル", "OK")
+                   Exact_msgc("", "click", 2, False, False, True, 0, "", "", "", clpbn, clk)
+                   Assert.Equal(1, clpbn)
                End Sub)
     End Sub
 

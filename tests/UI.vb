@@ -50,8 +50,8 @@ Public Module UI
     End Sub
 
     ''' <summary>
-    ''' Queues answers for the next dialogs: a button caption clicks that button; "=text" first
-    ''' types text into the dialog's text box.
+    ''' Queues answers for the next dialogs: a button caption clicks that button, "~caption" only
+    ''' moves the pointer onto it; "=text" first types text into the dialog's text box.
     ''' </summary>
     Public Sub Answer(ParamArray steps() As String)
         For Each s In steps
@@ -84,7 +84,8 @@ Public Module UI
             controls.OfType(Of TextBox).First().Text = answers.Dequeue().Substring(1)
         End If
         Dim b As Button = Nothing
-        If answers.Count > 0 Then b = controls.OfType(Of Button).FirstOrDefault(Function(x) x.Text = answers.Peek)
+        Dim hover = answers.Count > 0 AndAlso answers.Peek.StartsWith("~")
+        If answers.Count > 0 Then b = controls.OfType(Of Button).FirstOrDefault(Function(x) x.Text = answers.Peek.TrimStart("~"c))
         If b Is Nothing Then
             waited += 1
             If waited < 30 Then Return
@@ -95,7 +96,11 @@ Public Module UI
         End If
         waited = 0
         Seen.Add(text)
-        b.PerformClick()
+        If hover Then
+            GetType(Control).GetMethod("OnMouseEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(b, {EventArgs.Empty})
+        Else
+            b.PerformClick()
+        End If
     End Sub
 
     ''' <summary>Lets the program's events and timers run until cond holds or seconds pass.</summary>
