@@ -181,8 +181,7 @@ Public Class DataTests
         IO.File.WriteAllText(file, text, SJis)
         Fm.B_inport.PerformClick()
         Dim f = Global.SimpleSQLite.My.MyProject.Forms.F_inportvb
-        Dim drop = GetType(F_inportvb).GetMethod("T_inportd_DragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        drop.Invoke(f, {f.T_inportd, New DragEventArgs(New DataObject(DataFormats.FileDrop, {file}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Drop(f, "T_inportd_DragDrop", f.T_inportd, file)
         Assert.Equal(text.Replace(vbCrLf, vbLf), f.T_inportd.Text.Replace(vbCrLf, vbLf))
         Assert.Equal(CStr(text.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Length), f.L_row_total.Text)
         f.CB_frow.Checked = header

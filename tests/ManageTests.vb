@@ -95,8 +95,7 @@ Public Class ManageTests
                    Fm.CB_dolop.Checked = True
                    Fm.LB_colx.SelectedIndex = 4
                    Answer("OK")
-                   Dim drop = GetType(Fm_main).GetMethod("B_dorop_DragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                   drop.Invoke(Fm, {Fm.B_dorop, New DragEventArgs(New DataObject(DataFormats.FileDrop, {"/tmp/a folder"}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+                   Drop(Fm, "B_dorop_DragDrop", Fm.B_dorop, "/tmp/a folder")
                    Fm.CB_dolop.Checked = False
                    Assert.Equal("/tmp/a folder", LB_colxd(4))
                    Assert.Equal("/tmp/a folder", Fm.LB_colx.Items(4))

@@ -113,6 +113,12 @@ Public Module UI
         Return cond()
     End Function
 
+    ''' <summary>Drops a file or folder on a control, through the window's own DragDrop handler.</summary>
+    Public Sub Drop(window As Form, handler As String, target As Control, path As String)
+        window.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(window,
+            {target, New DragEventArgs(New DataObject(DataFormats.FileDrop, {path}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+    End Sub
+
     ''' <summary>Lets the program's events and timers run for a while.</summary>
     Public Sub Pump(Optional seconds As Double = 0.5)
         WaitUntil(Function() False, seconds)
