@@ -32,6 +32,7 @@ catchj:
         If gr_n = 0 Then
             Call Exact_msgc("", "履歴No.がまだ作成されていません。新規作成して下さい。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
             Me.Close()
+            Exit Sub
         End If
         ' Loading seeds the pending values from the saved ones and marks both as valid, so Save
         ' works without pressing either Set button first.

@@ -113,6 +113,10 @@ err_:
         Exit Sub
 err_:
         Debug.Print("Error! ")
+        ' Neither the old preview nor the unread file stays chosen for the import.
+        T_inportd.Text = ""
+        L_path.Text = ""
+        Exact_msgc("", "エラー！" & Environment.NewLine & f_path & "　を他のアプリで開いていませんか？閉じて再度実行して下さい。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
 
 
     End Sub
@@ -170,7 +174,8 @@ err_:
     Public Function GetLinesOfTextFile(ByVal FileName As String) As Integer
         On Error GoTo err_
 
-        Dim Rdr As New System.IO.StreamReader(FileName)
+        ' Shared like the preview's reader, so a file still open in another program is counted.
+        Dim Rdr As New System.IO.StreamReader(New System.IO.FileStream(FileName, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite))
         Dim C As Integer
         ' An empty file gives 0, and a trailing newline adds no extra line. If reading fails, the
         ' function returns 0.

@@ -89,10 +89,9 @@ MEET:
     End Sub
 
     ''' <summary>
-    ''' This also handles MyBase.Load, so it runs on the same load and ReDims the shared testButtons
-    ''' array.
+    ''' An earlier form of F_serch_Load, kept but not run at load.
     ''' </summary>
-    Private Sub F_input_Load_bak(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub F_input_Load_bak(ByVal sender As System.Object, ByVal e As System.EventArgs)
         On Error GoTo MEET
         Me.TopMost = True
         Me.AutoSize = True
@@ -111,10 +110,10 @@ MEET:
 
         ReDim testButtons(29)
         For ix = 0 To 29
-            testButtons(ic) = New Button
-            iy = testButtons(ic).Height * n1 * 2.3 + yp
-            testButtons(ic).SetBounds(xp + fx, iy, wd, he)
-            testButtons(ic).Name = "Button" & CType(ix, String)
+            testButtons(ix) = New Button
+            iy = testButtons(ix).Height * n1 * 2.3 + yp
+            testButtons(ix).SetBounds(xp + fx, iy, wd, he)
+            testButtons(ix).Name = "Button" & CType(ix, String)
             elabel = New Label
             Me.Controls.Add(elabel)
             iy = iy - 15

@@ -3,8 +3,7 @@ Partial Public Class Fm_main
     Inherits System.Windows.Forms.Form
 
     Public Sub csv_save_main(ByVal mo As String, ByVal msg_f As Boolean)
-        ' Any failure here, including in csv_save, ends with only a Debug line and no message to
-        ' the user.
+        ' Any failure here, including in csv_save, ends in L0 with a message to the user.
         On Error GoTo L0
 
         csv_fn_make()
@@ -55,6 +54,7 @@ Partial Public Class Fm_main
 
 L0:
         Debug.Print("Error! csv_save_main")
+        Exact_msgc("", "エラー！" & Environment.NewLine & csv_fn & Environment.NewLine & Err.Description, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk) '黄色
     End Sub
 
     Public Sub csv_save_main_memo(ByVal mo As String, ByVal msg_f As Boolean)
@@ -152,17 +152,21 @@ L0:
             For r As Integer = 0 To rowMax - 1
                 Dim ta As New List(Of String)
                 For c As Integer = 0 To DataGridView1.Columns.Count - 1
-                    ' A cell whose Value is Nothing throws here, while DBNull writes an empty
-                    ' field.
-                    ta.Add(DataGridView1(c, r).Value.ToString)
+                    ' A cell whose Value is Nothing or DBNull writes an empty field.
+                    Dim field As String = Convert.ToString(DataGridView1(c, r).Value)
+                    If field.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) > -1 Then field = """" & field.Replace("""", """""") & """"
+                    ta.Add(field)
                 Next
 
                 Dim tb() As String = ta.ToArray
-                ' Fields are written as-is with no quoting, and no header row is written.
+                ' A field holding a comma, quote or line break is quoted, and no header row is
+                ' written.
                 Dim tc As String = String.Join(",", tb)
                 wr.WriteLine(tc)
             Next
         End Using
+
+        If msg_f = True Then Exact_msgc("", csvPath & "　として保存しました。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk) '黄色
 
     End Sub
 
@@ -528,7 +532,10 @@ L0:
                     Next
 
                 Else
-
+                    ' The rows come from the last select, as in sub_serch_memo.
+                    dr.Close()
+                    cmd.CommandText = sql_ex_memo
+                    dr = cmd.ExecuteReader
                 End If
 
                 ' For code 201 the grid is never rebound. The deleted rows stay visible until the
@@ -544,6 +551,7 @@ L0:
                 End If
 
 
+                myTran.Commit()
                 Select Case exe_code
                     Case 201
                         Exact_msgc("", "削除完了しました。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk) '黄色
@@ -551,13 +559,13 @@ L0:
                 End Select
 
             Catch ex As Exception
+                ' Deletes already made in this call are undone.
+                If myTran IsNot Nothing Then myTran.Rollback()
+                Exact_msgc("", "エラー！" & Environment.NewLine & ex.Message, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk) '黄色
             Finally
-                ' This Finally also runs after an exception in the Try above. Deletes that already
-                ' executed are committed, and no rollback path exists.
                 TransactC_ori()
-                myTran.Commit()
 
-                dr.Close()
+                If dr IsNot Nothing Then dr.Close()
                 cmd.Dispose()
                 con.Close()
                 con.Dispose()
@@ -565,6 +573,7 @@ L0:
             '**********②
 
         Catch ex As Exception
+            Exact_msgc("", "エラー！" & Environment.NewLine & ex.Message, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk) '黄色
         Finally
         End Try
 

@@ -143,6 +143,7 @@ L0:     Debug.Print("Error! ")
         Dim zsb As String
         Dim zsc As Boolean
         Dim sff As String
+        Dim old_image As Image = Panel1.BackgroundImage
         For Each CellE As DataGridViewCell In DataGridView1.SelectedCells
             If IsDBNull(DataGridView1.CurrentCell.Value) Then
                 Exit Sub
@@ -168,6 +169,8 @@ L0:     Debug.Print("Error! ")
             End If
             If zsa Then
                 If sff <> image_memo Then
+                    ' Set first, so that a file that does not load is not tried again at each tick.
+                    image_memo = sff
                     zsb = System.IO.Path.GetExtension(sff)
                     zsb = zsb.ToLower
 
@@ -198,6 +201,7 @@ L0:     Debug.Print("Error! ")
             image_memo = sff
             Exit For
         Next
+        If old_image IsNot Nothing AndAlso old_image IsNot Panel1.BackgroundImage Then old_image.Dispose()
 
         Return
 L0:     Debug.Print("Error! ")
@@ -287,6 +291,7 @@ L0:     Debug.Print("Error! ")
                     While db_dr.Read()
                         dataT.Columns.Add(db_dr.GetString(1), GetType(String))
                     End While
+                    db_dr.Close()
 
                     db_cmd = .CreateCommand
 
@@ -302,9 +307,10 @@ L0:     Debug.Print("Error! ")
 
 
                 Catch ex As Exception
+                    Exact_msgc("", "エラー！" & Environment.NewLine & ex.Message, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
                 Finally
-                    r_transaction.Commit()
-                    db_dr.Close()
+                    If r_transaction IsNot Nothing Then r_transaction.Commit()
+                    If db_dr IsNot Nothing Then db_dr.Close()
                     db_cmd.Dispose()
                     .Close()
                     .Dispose()
@@ -412,13 +418,16 @@ L0:     Debug.Print("Error! ")
 
                         db_cmd.ExecuteNonQuery()
                     Next
+                    r_transaction.Commit()
                     Exact_msgc("", "編集実行しました。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
 
                 Catch ex As Exception
+                    ' Rows already written in this call are undone, so none of them is kept.
+                    If r_transaction IsNot Nothing Then r_transaction.Rollback()
+                    Exact_msgc("", "エラー！" & Environment.NewLine & ex.Message, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
                 Finally
 
                     TransactC_ori()
-                    r_transaction.Commit()
                     db_cmd.Dispose()
                     .Close()
                     .Dispose()

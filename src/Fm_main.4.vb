@@ -203,10 +203,9 @@ Err_:
 
         On Error GoTo Err_
 
-        If IsNumeric(TB_ini_kensu.Text) = True Then
+        ' Text such as "1.5" is not a whole number and is refused like any other text.
+        If Integer.TryParse(TB_ini_kensu.Text, Nothing) = True Then
 
-            ' IsNumeric also accepts text such as "1.5" that Integer.Parse rejects; that goes to
-            ' Err_ and nothing is saved.
             If Integer.Parse(TB_ini_kensu.Text) < 0 Then
                 ' A negative count is replaced by 10 and that value is then saved; zero is kept.
                 TB_ini_kensu.Text = "10"
@@ -414,6 +413,7 @@ Err_:
         Exit Sub
 Err_:
         Debug.Print("Error! listbox_put")
+        LB_com.Visible = True
 
     End Sub
 
@@ -461,6 +461,8 @@ Err_:
         Exit Sub
 Err_:
         Debug.Print("Error! comlist_read")
+        If Sr IsNot Nothing Then Sr.Close()
+        Call z_M_msgb.Exact_msgc("", "エラー！" & Environment.NewLine & MAIN.set_path_mas & Environment.NewLine & Err.Description, 1, False, False, z_M_msgb.Exact_mbs, 0, "", "", "", z_M_msgb.clpbn, z_M_msgb.clk)
 
 
     End Sub
@@ -500,9 +502,9 @@ Err_:
         bufByte = buf.GetBytes(Mystring)
         returnStr = buf.GetString(bufByte, 0, nLen)
 
-        '最後の1バイトに１バイト文字の最初のうちの1バイトが入り、もう１バイトが入る部
-        'はずの場所に\0が入ることになるのでそこを削除
-        If returnStr.EndsWith(Chr(0)) Then
+        ' A cut inside a full-width character decodes to a character that the input does not hold
+        ' there (a replacement character, or a \0), so the result is then no prefix of the input.
+        If Not Mystring.StartsWith(returnStr, StringComparison.Ordinal) Then
             ' Dropping the half character and adding one space keeps the result exactly nLen bytes
             ' wide.
             returnStr = buf.GetString(bufByte, 0, nLen - 1) & " "
@@ -530,13 +532,14 @@ Err_:
 
         myP = MAIN.db_now_path
 
-        If MAIN.coml(LB_com.SelectedIndex, 1) = MAIN.db_now_path And 0 Then
-            Call z_M_msgb.Exact_msgc("", "データベースは既に選択されています。", 1, False, False, z_M_msgb.Exact_mbs, 0, "", "", "", z_M_msgb.clpbn, z_M_msgb.clk)
+        If LB_com.SelectedIndex = -1 Then
+            Call z_M_msgb.Exact_msgc("", "データベースを選択して下さい。", 1, False, False, z_M_msgb.Exact_mbs, 0, "", "", "", z_M_msgb.clpbn, z_M_msgb.clk)
             Exit Sub
         End If
 
-        If LB_com.SelectedIndex = -1 Then
-            Call z_M_msgb.Exact_msgc("", "データベースを選択して下さい。", 1, False, False, z_M_msgb.Exact_mbs, 0, "", "", "", z_M_msgb.clpbn, z_M_msgb.clk)
+        If MAIN.coml(LB_com.SelectedIndex, 1) = MAIN.db_now_path And 0 Then
+            Call z_M_msgb.Exact_msgc("", "データベースは既に選択されています。", 1, False, False, z_M_msgb.Exact_mbs, 0, "", "", "", z_M_msgb.clpbn, z_M_msgb.clk)
+            Exit Sub
         End If
 
         DataGridView1.DataSource = Nothing
@@ -963,6 +966,7 @@ Err_:
         e.Graphics.DrawString(LB_col.Items(e.Index), e.Font, foreBrush, _
             New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, _
             e.Bounds.Height))
+        foreBrush.Dispose()
 
         'フォーカス矩形を描画する
         e.DrawFocusRectangle()
@@ -1012,6 +1016,7 @@ Err_:
         e.Graphics.DrawString(LB_colx.Items(e.Index), e.Font, foreBrush, _
             New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, _
             e.Bounds.Height))
+        foreBrush.Dispose()
 
         'フォーカス矩形を描画する
         e.DrawFocusRectangle()
@@ -1061,6 +1066,7 @@ Err_:
         e.Graphics.DrawString(LB_serch.Items(e.Index), e.Font, foreBrush, _
             New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, _
             e.Bounds.Height))
+        foreBrush.Dispose()
 
         'フォーカス矩形を描画する
         e.DrawFocusRectangle()

@@ -29,6 +29,7 @@ Partial Public Class Fm_main
         End If
 
         e.Graphics.DrawString(LB_serch_d1.Items(e.Index), e.Font, fbrush, New System.Drawing.RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)) '色
+        fbrush.Dispose()
         'フォーカスレクト描く
         e.DrawFocusRectangle()
 
@@ -62,6 +63,7 @@ non_err_end_drawitem1: '項目無し対応
         End If
 
         e.Graphics.DrawString(LB_serch_d2.Items(e.Index), e.Font, fbrush, New System.Drawing.RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)) '色
+        fbrush.Dispose()
         'フォーカスレクト描く
         e.DrawFocusRectangle()
 
@@ -281,7 +283,7 @@ err_end:
             Exit Sub
         End If
 
-        Call record_add() 'データベース追加
+        If Not record_add() Then Exit Sub 'データベース追加
         kensu_get(kensu)
         L_rown.Text = kensu
         stx = "行を追加しました。表示をクリアしますか？" & Environment.NewLine & Environment.NewLine & "続けてデータ編集して別行を追加する場合はクリアせず、編集して下さい。"
@@ -360,7 +362,9 @@ err_end:
         sel_n1 = sel_n
 
         vstr = Exact_Inputbox("入力してください", vstr_d1, 1, Cancel1) '項目名 input(手入力）
+        ' Cancel, like a refused value below, keeps the previous value, which the caller saves.
         If Cancel1 = True Then
+            Return vstr_d1
         Else
 
             If t_st <> "=" And t_st <> "≒" Then
@@ -369,7 +373,7 @@ err_end:
                 If M_chk.Validation.IsNumeric(vstr) = False Then
                     Call Exact_msgc("", "数値を入力する必要があります。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
 
-                    Return d_serch_d1
+                    Return vstr_d1
                 End If
 
             End If
@@ -381,7 +385,7 @@ err_end:
                 If suti_c(vstr) >= suti_c(LB_serch_d2.Items(sel_n)) And suti_c(LB_serch_d2.Items(sel_n)) <> 0 Then
                     Call Exact_msgc("", LB_serch_d2.Items(sel_n) & "　よりも小さい必要があります。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
 
-                    Return d_serch_d1
+                    Return vstr_d1
                 End If
             End If
         End If
@@ -428,7 +432,7 @@ err_end:
                     Call Exact_msgc("", "数値を入力する必要があります。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
 
 
-                    Return d_serch_d2
+                    Return vstr_d2
                 End If
             End If
             If t_st = "<x<" Or t_st = "<=x<=" Then
@@ -438,7 +442,7 @@ err_end:
                 If suti_c(vstr) <= suti_c(LB_serch_d1.Items(sel_n)) Then
                     Call Exact_msgc("", LB_serch_d1.Items(sel_n) & "　よりも大きい必要があります。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
 
-                    Return d_serch_d2
+                    Return vstr_d2
                 End If
             End If
         End If

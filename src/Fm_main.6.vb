@@ -65,6 +65,8 @@ Partial Public Class Fm_main
 
                     End If
 
+                Else
+                    edit_ingf = False
                 End If
             End If
 
@@ -701,6 +703,7 @@ ErrorHandler:
         fnt.Dispose()
         gr.Dispose()
         '表示する
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = bit_map1
 
         Return
@@ -738,6 +741,7 @@ ErrorHandler:
         fnt.Dispose()
         gr.Dispose()
         '表示する
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = bit_map1
 
         Return

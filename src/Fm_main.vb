@@ -372,7 +372,7 @@ ErrorHandler:
     ''** 条件が無い場合は処理しない
     If B_searchw.Text = "" Then
       ' An empty search text jumps to EndHandler. The button and timer are restored there, and the
-      ' CSV export still runs when exel_f is True.
+      ' CSV export is skipped, as the grid holds no new result.
       Call Exact_msgc("", "検索文字を入力して下さい。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
       GoTo EndHandler
 
@@ -399,7 +399,7 @@ EndHandler:
 
 
     ' The export runs after the grid has been refilled, so it works on the new results.
-    If exel_f = True Then
+    If exel_f = True And B_searchw.Text <> "" Then
 
       ''csv_fn: 出力にcsv を使っている
       Call csv_save_main(1, False)

@@ -757,15 +757,17 @@ L0:
 
         For icnt = 1 To max_columns - 1
             If tmp_inport(icnt) = "" Then
+                tmp = "NULL"
             Else
-                tmp = "'" & tmp_inport(icnt) & "'"
+                tmp = "'" & Replace(tmp_inport(icnt), "'", "''") & "'"
             End If
+            rec_addi = rec_addi & tmp & ","
         Next icnt
 
-        If LB_colxd(icnt) = " " Then
+        If tmp_inport(icnt) = "" Then
             tmp = "NULL"
         Else
-            tmp = tmp_inport(icnt)
+            tmp = "'" & Replace(tmp_inport(icnt), "'", "''") & "'"
         End If
 
         rec_addi = rec_addi & tmp
@@ -891,13 +893,13 @@ L0:
         Debug.Print("Error! ")
     End Function
 
-    Public Sub record_add()
+    Public Function record_add()
         Dim Cmd As SQLiteCommand
         Dim Conn As SQLiteConnection
         Dim tx As SQLiteTransaction
 
         If db_now_path = "" Then
-            Exit Sub
+            Exit Function
         End If
         Conn = New SQLiteConnection
 
@@ -906,7 +908,7 @@ L0:
              & db_now_path & ";New=False;Compress=True;"
 
         If Not BeginT_ori(True) Then
-            Exit Sub
+            Exit Function
         End If
         Try
             Conn.Open()
@@ -915,10 +917,13 @@ L0:
                 Cmd.CommandText = "insert into TABLE1 values(" & rec_add() & ")"
                 tx = Conn.BeginTransaction()
                 Cmd.ExecuteNonQuery()
+                tx.Commit()
+                record_add = True
             Catch ex As Exception
+                If tx IsNot Nothing Then tx.Rollback()
+                Exact_msgc("", "エラー！" & Environment.NewLine & ex.Message, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
             Finally
                 TransactC_ori()
-                tx.Commit()
                 Cmd.Dispose()
                 Conn.Close()
                 Conn.Dispose()
@@ -926,7 +931,7 @@ L0:
         Catch ex As Exception
         End Try
 
-    End Sub
+    End Function
     Public Sub data_edit_ex()
 
         Dim Cmd As SQLiteCommand
@@ -949,16 +954,18 @@ L0:
                 Cmd.Parameters.AddWithValue("@ssid", LB_colxd(0))
                 tx = Conn.BeginTransaction()
                 Cmd.ExecuteNonQuery()
-            Catch ex As Exception
-            Finally
                 tx.Commit()
+                Exact_msgc("", "編集実行しました。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
+            Catch ex As Exception
+                If tx IsNot Nothing Then tx.Rollback()
+                Exact_msgc("", "エラー！" & Environment.NewLine & ex.Message, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
+            Finally
                 Cmd.Dispose()
                 Conn.Close()
                 Conn.Dispose()
             End Try
         Catch ex As Exception
         End Try
-        Exact_msgc("", "編集実行しました。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
     End Sub
 
     Public Sub inport_ex()
@@ -978,6 +985,7 @@ L0:
         csvRecords.Clear()
         csv_read()
 
+        If cchk_fbackup(False) = False Then Exit Sub
 
         '列の内容をチェック
         If F_inportvb.CB_coli.Checked Then
@@ -1006,9 +1014,6 @@ L0:
             Next ix
             col_edit(True)
         End If
-
-
-        If cchk_fbackup(False) = False Then Exit Sub
 
 
         Conn = New SQLiteConnection
@@ -1069,6 +1074,7 @@ L0:
                     F_inportvb.L_row_count.Text = (idx + 1)
                     F_inportvb.Refresh()
                 Next idx
+                tx.Commit()
                 inp_end = True
                 tmpc = "インポートしました。" & Environment.NewLine & _
                        "インポートする前の状態に戻すには、バックアップしたファイルを手操作でもどして下さい。" & Environment.NewLine & _
@@ -1080,9 +1086,10 @@ L0:
                 End If
                 Exit Sub
             Catch ex As Exception
-
+                ' The rows inserted before the error are undone: nothing of this import is kept.
+                If tx IsNot Nothing Then tx.Rollback()
+                Exact_msgc("", "エラー！" & Environment.NewLine & ex.Message, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
             Finally
-                tx.Commit()
                 Cmd.Dispose()
             End Try
         Catch ex As Exception
@@ -1093,10 +1100,6 @@ L0:
         End Try
 
         Debug.Print("Error! ")
-        tx.Commit()
-        Cmd.Dispose()
-        Conn.Close()
-        Conn.Dispose()
     End Sub
     Public Function ip_col_chk()
         Dim ix, idx, idcn As Integer

@@ -417,10 +417,10 @@ Module M_DataAdapter
 
         Dim adapter As New SQLiteDataAdapter()
         Dim dt As New DataTable()
-        Dim cn As New SQLiteConnection
+        Dim cn As New SQLiteConnection("Version=3;Data Source=" & db_now_path & ";New=False;Compress=True;")
         Try
             If cn.State <> ConnectionState.Open Then
-                Return dt
+                cn.Open()
             End If
             adapter = New SQLiteDataAdapter(strSQL, cn)
             adapter.Fill(dt)
@@ -429,6 +429,8 @@ Module M_DataAdapter
             Throw New Exception(ex.Message)
         Catch ex As Exception
             Throw New Exception(ex.Message)
+        Finally
+            cn.Dispose()
         End Try
         Return dt
     End Function
@@ -437,12 +439,13 @@ Module M_DataAdapter
 
         Dim n As Integer = -1
         Dim cmd As SQLiteCommand
-        Dim cn As New SQLiteConnection
+        Dim cn As New SQLiteConnection("Version=3;Data Source=" & db_now_path & ";New=False;Compress=True;")
 
         Try
             If cn.State <> ConnectionState.Open Then
-                Return n
+                cn.Open()
             End If
+            cmd = cn.CreateCommand()
             cmd.CommandText = strSQL
             n = cmd.ExecuteNonQuery()
             _successCount += n
@@ -451,6 +454,8 @@ Module M_DataAdapter
             Throw New Exception(ex.Message)
         Catch ex As Exception
             Throw New Exception(ex.Message)
+        Finally
+            cn.Dispose()
         End Try
         Return n
     End Function

@@ -112,7 +112,7 @@ ER:
             sw.WriteLine(RIREKI_D(i))
         Next
         sw.Close()
-        RIREKI_NN = i - 1
+        NN_make()
         Exit Sub
 ER:
         Debug.Print("Error! RIREKI_WRITE")

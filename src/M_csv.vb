@@ -17,8 +17,8 @@ Module M_csv
     ''' <summary>
     ''' Reads the file at inport_fpath in two passes. The first pass finds the widest row. The
     ''' second stores every row as an array of cmax+1 slots, and slots past a short row's own fields
-    ''' stay Nothing. On error the rest of the file is skipped, and rows already added stay in
-    ''' csvRecords.
+    ''' stay Nothing. On error the file is closed, a message shows and the error goes on to the
+    ''' caller, so an import stops before it writes anything.
     ''' </summary>
     Public Sub csv_read()
         On Error GoTo L0 'エラー処理
@@ -64,7 +64,11 @@ Module M_csv
 
         Exit Sub
 L0:
-        Debug.Print("Error! " & Err.Description)
+        Dim read_err As String = Err.Description
+        Debug.Print("Error! " & read_err)
+        If csv_handle IsNot Nothing Then csv_handle.Close()
+        Exact_msgc("", "エラー！" & Environment.NewLine & inport_fpath & Environment.NewLine & read_err, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
+        Throw New ApplicationException(read_err)
     End Sub
     ''' <summary>
     ''' Returns the largest field upper bound, i.e. the field count minus one, and 0 for an empty
@@ -98,6 +102,7 @@ L0:
 ' Reached only through On Error, because Return above ends the normal path.
 L0:
         Debug.Print("Error! " & Err.Description)
+        If csv_handle IsNot Nothing Then csv_handle.Close()
 
     End Function
 
@@ -207,6 +212,7 @@ L0:
 
         Dim dgv As DataGridView
         Dim stTmp, Str1, Str2, stLine As String
+        Dim add_rows As Boolean = Fm_main.DataGridView1.AllowUserToAddRows
         Try
             Str1 = """"
             Str2 = ""","
@@ -227,16 +233,14 @@ L0:
 
             Next
             sw.WriteLine(stLine)
-            ' This hides the new-row placeholder, so RowCount covers only data rows. The setting
-            ' is left off after saving.
+            ' This hides the new-row placeholder, so RowCount covers only data rows. Finally turns
+            ' it back on.
             Fm_main.DataGridView1.AllowUserToAddRows = False
             For i As Integer = 0 To dgv.RowCount - 1
                 stLine = ""
                 For j As Integer = 0 To dgv.Columns.Count - 1
-                    ' A database null gives an empty string. A cell whose Value is Nothing makes
-                    ' ToString throw, and the exception leaves the method with the lines written
-                    ' so far.
-                    stTmp = dgv.Item(j, i).Value.ToString()
+                    ' A database null or a cell whose Value is Nothing gives an empty string.
+                    stTmp = Convert.ToString(dgv.Item(j, i).Value)
                     If stTmp.IndexOf(""""c) > -1 Then
                         '値に【"】が含まれている時
                         stTmp = stTmp.Replace("""", """""")
@@ -255,6 +259,7 @@ L0:
             If Not sw Is Nothing Then
                 sw.Dispose()
             End If
+            Fm_main.DataGridView1.AllowUserToAddRows = add_rows
         End Try
     End Sub
 End Module

@@ -109,15 +109,16 @@ ErrHandler:
 
             If LB_colxd_dg(ii) = " " Then
             Else
-                str = data_edit_code() & col_name(ii) & "=" & qt & ","
+                qt = "'" & Replace(LB_colxd_dg(ii), "'", "''") & "'"
+                str = str & col_name(ii) & "=" & qt & ","
             End If
             ii = ii + 1
         Loop Until ii > 98
 
-        If LB_colxd(ii) = " " Then
+        If LB_colxd_dg(ii) = " " Then
             qt = "NULL"
         Else
-            qt = "'" & Replace(LB_colxd(ii), "'", "''") & "'"
+            qt = "'" & Replace(LB_colxd_dg(ii), "'", "''") & "'"
         End If
 
         str = str & col_name(ii) & "=" & qt

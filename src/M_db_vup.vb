@@ -21,8 +21,7 @@ Module M_db_vup
         If db_ver_chk_Aadd() = False Then
             Select Case MsgBox("変換を実行しますか？", MsgBoxStyle.YesNo, "変換処理")
                 Case MsgBoxResult.Yes
-                    SQL_CMD_add()
-                    MsgBox("変換しました。")
+                    If SQL_CMD_add() Then MsgBox("変換しました。")
 
                     Exit Sub
                 Case MsgBoxResult.No
@@ -97,8 +96,8 @@ Module M_db_vup
                 End While
             Catch ex As Exception
             Finally
-                tran.Commit()
-                dr.Close()
+                If tran IsNot Nothing Then tran.Commit()
+                If dr IsNot Nothing Then dr.Close()
                 cm.Dispose()
                 cn.Close()
                 cn.Dispose()
@@ -135,16 +134,18 @@ Module M_db_vup
                     Do
                         cm.CommandText = "alter table " & "TABLE1" _
                                 & " add column FD0" & i
-                        ' If one ALTER fails, the loop stops. The columns already added are still
-                        ' committed in Finally.
+                        ' If one ALTER fails, the loop stops and the columns already added are rolled
+                        ' back.
                         cm.ExecuteNonQuery()
                         i = i + 1
                     Loop Until i > 99
+                    tran.Commit()
+                    SQL_CMD_add = True
 
                 Catch ex As Exception
+                    If tran IsNot Nothing Then tran.Rollback()
                     Exact_msgc("", "エラー！", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
                 Finally
-                    tran.Commit()
                     cm.Dispose()
                 End Try
 

@@ -48,8 +48,10 @@ Module M_inchk
                 End If
 
             End If
+            subKey.Close()
 
         Next subName
+        key.Close()
 
         '2010以上ならtrue
         If rn_tf = True Then

@@ -112,8 +112,8 @@ Error1: Debug.Print("Error! ")
             Exact_msgc("", "入力したデータは、" & input_kd(no) & "ではありません。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
         Else
             ' A correction is reported only when the checker produced a non-empty value that
-            ' differs from the input, e.g. postal "1234567" becomes "123-4567". An empty result,
-            ' such as zero through "#,#", is never reported.
+            ' differs from the input, e.g. postal "1234567" becomes "123-4567". An empty result is
+            ' never reported.
             If (Not ret_d = "") And (Not ch_data = ret_d) Then
                 Exact_msgc("", "【" & ch_data & "】を【" & ret_d & "】に修正しました。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
             End If
@@ -146,9 +146,9 @@ Error1: Debug.Print("Error! ")
 
         ''''数字3区切り　Lngとか何でもOK
         If (Double.TryParse(str, d)) Then
-            ' "#,#" groups by thousands and drops decimals with rounding: 1234567.8 gives
-            ' "1,234,568". Zero gives "", so nothing is reported as a change.
-            ret_d = d.ToString("#,#")
+            ' "#,0" groups by thousands and drops decimals with rounding: 1234567.8 gives
+            ' "1,234,568", and zero gives "0".
+            ret_d = d.ToString("#,0")
             fu_suti3 = True
         Else
             fu_suti3 = False
@@ -180,7 +180,7 @@ Error1: Debug.Print("Error! ")
         ' A seven-character number gets a hyphen after the third character: "1234567" becomes
         ' "123-4567".
         If tg_w.Length = 7 Then
-            If (Double.TryParse(tg_w, d)) Then
+            If System.Text.RegularExpressions.Regex.IsMatch(tg_w, "^\d{7}$", System.Text.RegularExpressions.RegexOptions.ECMAScript) Then
                 ret_d = Left(tg_w, 3) & "-" & Mid(tg_w, 4, 4)
                 fu_yubin = True
             Else

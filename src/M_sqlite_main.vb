@@ -57,6 +57,7 @@ Module M_sqlite_main
                     Connection.Dispose()
                 End Try
             Catch ex As Exception
+                Exact_msgc("", "データベースが作成出来ません。" & Environment.NewLine & ex.Message, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
             End Try
 
         End If
@@ -253,8 +254,7 @@ error1:
         Connection = New System.Data.SQLite.SQLiteConnection("Version=3;Data Source=" & s_path & "\" & S_DB & ";New=False;Compress=True;")
         Connection.Open()
         Command = Connection.CreateCommand()
-        ' Reads FS_table0, not tb_name.
-        Command.CommandText = "PRAGMA table_info(FS_table0)"  'FS_TABLE0_ARU_
+        Command.CommandText = "PRAGMA table_info(" & tb_name & ")"
 
         DR = Command.ExecuteReader
         While DR.Read()
@@ -263,6 +263,7 @@ error1:
             cs = cs + 1
         End While
 
+        DR.Close()
         Command.Dispose()
         Connection.Close()
         Connection.Dispose()
@@ -326,10 +327,11 @@ error1:
 
         ' サブキー一覧を取得する。
         skr = regkey.GetSubKeyNames()
+        regkey.Close()
         ' サブキー一覧を表示する。
         r = False
         For Each cx In skr
-            MsgBox(cx)
+            Debug.Print(cx)
             ' IndexOf is case-sensitive. A result of 0 or more means the name contains the text.
             If Not 0 > cx.IndexOf("Visual Studio 201") Then r = True
             If Not 0 > cx.IndexOf("Visual Studio 202") Then r = True

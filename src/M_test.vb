@@ -23,6 +23,7 @@ Module M_test
                 ' method ends.
                 t0.Columns.Add(dr.GetString(1), GetType(String))
             End While
+            dr.Close()
             dr = com.ExecuteReader()
             tran.Commit()
             dr.Close()

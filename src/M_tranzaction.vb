@@ -80,8 +80,10 @@ Module M_tranzaction
                 Exact_msgc("", "以下のパソコンが、データベースにアクセス中です。" & Environment.NewLine & Environment.NewLine & n5 & Environment.NewLine & "アクセス異常時は、基本的に該当パソコンからアクセスの取り消し作業を行って下さい。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
                 Exact_msgc("", "該当パソコンから取り消し作業が出来ない場合は、" & Environment.NewLine & Environment.NewLine & n5 & Environment.NewLine & "本操作で取り消しを行う事が出来ます。取り消ししますか？", 2, False, False, True, 0, "", "", "", clpbn, clk)
                 If clpbn = 1 Then
-                    ' Only the first listed marker is deleted, whichever PC it belongs to.
-                    TransactC_other(ts_files(0))
+                    ' Every listed marker is deleted.
+                    For Each ts_file In ts_files
+                        TransactC_other(ts_file)
+                    Next
                 End If
             End If
             Return False

@@ -31,8 +31,8 @@ Module z_M_password
         If passw_cha_function(w_p, new_pw) Then
             Dim enc_d As String
 
-            MAIN.ad_password = new_pw
-            enc_ex(MAIN.ad_password, enc_d)
+            If admin_F Then MAIN.ad_password = new_pw Else MAIN.pu_password = new_pw
+            enc_ex(new_pw, enc_d)
 
             If admin_F Then
                 MAIN.SQL_CMD1(111, "FD001", enc_d, "", "")
@@ -173,6 +173,7 @@ Err_proc:
         Else
 
         End If
+        f.Dispose()
 
         If passw_sSecretKey = "" Then
             new_pw = password_save
@@ -210,6 +211,7 @@ Err_proc:
         Else
 
         End If
+        f.Dispose()
 
         If pw_d = passw_sSecretKey Then
             z_M_msgb.Exact_msgc("", "パスワード OK", 1, False, False, z_M_msgb.Exact_mbs, 0, "", "", "", z_M_msgb.clpbn, z_M_msgb.clk)

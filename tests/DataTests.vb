@@ -52,10 +52,13 @@ Public Class DataTests
                    ' Excel: searches with the word, writes the result, then hands it to Excel (the host's part).
                    Threading.Thread.Sleep(1100)
                    Fm.B_searchw.Text = "りんご"
+                   Answer("OK")
                    Fm.Button6.PerformClick()
                    Dim written = IO.Directory.GetFiles(csv).Select(Function(f) IO.File.ReadAllText(f, SJis)).ToList()
                    Assert.Equal(2, written.Count)
-                   Assert.Contains(written, Function(t) t.Contains(",りんご,a,b,"))
+                   Assert.Contains(written, Function(t) t.Contains(",りんご,""a,b"","))
+                   ' Here no Excel opens the file, and the program says so.
+                   Assert.StartsWith("エラー！", UI.Seen.Single())
                End Sub)
     End Sub
 
@@ -86,6 +89,22 @@ Public Class DataTests
                    Fm.Button12.PerformClick()
                    Assert.Equal({"edited", "new"}, Sql("SELECT " & col_name(1) & " FROM TABLE1 ORDER BY SSID"))
                    Assert.Equal("2", Fm.L_rown.Text)
+
+                   ' A row the database refuses stops the write, and the rows before it are undone.
+                   Insert({"third"})
+                   Sql("CREATE TRIGGER refuse BEFORE UPDATE ON TABLE1 WHEN NEW.FD001='bad' BEGIN SELECT RAISE(ABORT,'refused'); END")
+                   Fm.データ表示TS.PerformClick()
+                   Fm.DataGridView1(1, 0).Value = "e1"
+                   Fm.DataGridView1(1, 1).Value = "bad"
+                   Fm.DataGridView1(1, 2).Value = "e3"
+                   For Each r As DataGridViewRow In Fm.DataGridView1.Rows
+                       r.Selected = Not r.IsNewRow
+                   Next
+                   Answer("OK", "OK")
+                   Fm.Button14.PerformClick()
+                   Sql("DROP TRIGGER refuse")
+                   Assert.StartsWith("エラー！", UI.Seen.Last())
+                   Assert.Equal({"edited", "new", "third"}, Sql("SELECT " & col_name(1) & " FROM TABLE1 ORDER BY SSID"))
                End Sub)
     End Sub
 
@@ -208,6 +227,22 @@ Public Class DataTests
                    Assert.Equal({"りんご", "b,c", "d", "x", "p"}, Sql("SELECT " & col_name(1) & " FROM TABLE1 ORDER BY SSID"))
                    Assert.Equal({"1", "2", "3", "y", "q"}, Sql("SELECT " & col_name(2) & " FROM TABLE1 ORDER BY SSID"))
                    Assert.Equal(5, RowCount())
+
+                   ' A row the database refuses undoes the whole import, and the program says so.
+                   Sql("CREATE TRIGGER refuse BEFORE INSERT ON TABLE1 WHEN NEW.FD001='bad' BEGIN SELECT RAISE(ABORT,'refused'); END")
+                   Import("ok,1" & vbCrLf & "bad,2" & vbCrLf, False, False)
+                   Sql("DROP TRIGGER refuse")
+                   Assert.StartsWith("エラー！", UI.Seen.Last())
+                   Assert.Equal(5, Sql("SELECT SSID FROM TABLE1").Count)
+
+                   ' A CSV that cannot be read is not imported, and the file is let go.
+                   before = IO.Directory.GetFiles(bak).Length
+                   Import("a,b" & vbCrLf & """c,d" & vbCrLf, False, False)
+                   Assert.StartsWith("エラー！", UI.Seen.Last())
+                   Assert.Equal(5, Sql("SELECT SSID FROM TABLE1").Count)
+                   Assert.Equal(before, IO.Directory.GetFiles(bak).Length)
+                   Using New IO.FileStream(inport_fpath, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None)
+                   End Using
                End Sub)
     End Sub
 
@@ -255,6 +290,13 @@ Public Class DataTests
                    Assert.Contains("パスワード OK", UI.Seen)
                    SQL_CMD1(112, "", "", "", "")
                    Assert.Equal("next", ad_password)
+
+                   ' The user password is stored as such and leaves the admin password alone.
+                   Answer("=user", "OK", "OK")
+                   Fm.B_password_p.PerformClick()
+                   Assert.Equal("next", ad_password)
+                   SQL_CMD1(112, "", "", "", "")
+                   Assert.Equal({"next", "user"}, {ad_password, pu_password})
                    Assert.Equal(0, Pending())
                End Sub)
     End Sub

@@ -57,6 +57,17 @@ Public Class ManageTests
                    Fm.B_deex.PerformClick()
                    Assert.Contains(UI.Seen, Function(s) s.StartsWith("書き込み出来ません。"))
                    Assert.Equal({"other"}, Sql("SELECT FD001 FROM TABLE1"))
+
+                   ' A write that fails, here on a database another client holds, says so.
+                   now_data_get()
+                   Answer("OK")
+                   Fm.B_deex.PerformClick()
+                   Fm.LB_colx.SelectedIndex = 1
+                   Answer("=mine", "OK", "OK", "OK")
+                   Fm.edit_add_ex()
+                   Locked(Sub() Fm.B_deex.PerformClick())
+                   Assert.StartsWith("エラー！", UI.Seen.Last())
+                   Assert.Equal({"other"}, Sql("SELECT FD001 FROM TABLE1"))
                    SQL_CMD1(271, "FD002", "", "", "")
                    SQL_CMD1(272, "", "", "", "")
                End Sub)
@@ -76,6 +87,11 @@ Public Class ManageTests
                    Fm.LB_colx.SelectedIndex = 1
                    Answer("=added", "OK")
                    Fm.edit_add_ex()
+                   ' While another client holds the database the add fails, and says so.
+                   Answer("OK", "OK")
+                   Locked(Sub() Fm.B_radd.PerformClick())
+                   Assert.StartsWith("エラー！", UI.Seen.Last())
+                   Assert.Empty(Sql("SELECT FD001 FROM TABLE1"))
                    Answer("OK", "OK")
                    Fm.B_radd.PerformClick()
                    Assert.Equal(0, Pending())
@@ -152,6 +168,14 @@ Public Class ManageTests
                    Assert.Equal("20", get_sql_serch(db_now_path & "_2_2"))
                    Fm.get_serch_inid1()
                    Assert.Equal("10", LB_serchd1(2))
+                   ' Cancelling value 1, or a value that is refused, keeps the one saved.
+                   Fm.LB_serch_d1.SelectedIndex = 2
+                   Answer("キャンセル")
+                   Fm.atai1_ex()
+                   Answer("=abc", "OK", "OK")
+                   Fm.atai1_ex()
+                   Assert.Equal("10", LB_serchd1(2))
+                   Assert.Equal("10", get_sql_serch(db_now_path & "_1_2"))
 
                    Fm.B_serch_acl.PerformClick()
                    Assert.Equal("", get_sql_serch(db_now_path & "_0_1"))
@@ -250,6 +274,8 @@ Public Class ManageTests
                    Answer("OK")
                    Assert.True(input_tchk("桁区切り数値", "1234567", ret))
                    Assert.Equal("1,234,567", ret)
+                   Assert.True(input_tchk("桁区切り数値", "0", ret))
+                   Assert.Equal("0", ret)
                    Answer("OK")
                    Assert.False(input_tchk("電話番号", "0312345678", ret))
                    Assert.True(input_tchk("電話番号", "03-1234-5678", ret))

@@ -190,6 +190,18 @@ Public Module UI
         Next
     End Sub
 
+    ''' <summary>Runs body while another client holds the database's write lock.</summary>
+    Public Sub Locked(body As Action)
+        Using other As New System.Data.SQLite.SQLiteConnection("Data Source=" & db_now_path)
+            other.Open()
+            Using cmd = other.CreateCommand()
+                cmd.CommandText = "BEGIN IMMEDIATE"
+                cmd.ExecuteNonQuery()
+            End Using
+            body()
+        End Using
+    End Sub
+
     ''' <summary>Runs SQL straight on the database (@p1, @p2... take the values) and returns the first column of its rows.</summary>
     Public Function Sql(text As String, ParamArray values() As Object) As List(Of String)
         Dim result As New List(Of String)

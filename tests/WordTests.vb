@@ -80,8 +80,12 @@ Public Class WordTests
                    Assert.Equal("UPPER", Fm.B_searchw.Text)
                    Assert.Equal("UPPER", RIREKI_D.Last())
 
+                   ' The OK colour is read back into its own box, so a later save keeps it.
+                   Fm.B_searchw.PerformClick()
+                   Settings(Sub(s) s.CheckBox8.Checked = True)
                    Fm.B_searchw.PerformClick()
                    Settings(Sub(s) s.CheckBox6.Checked = False)
+                   Assert.True(CBool(INI_D(10)))
                    Search("banana")
                    Fm.B_searchw.PerformClick()
                    Settings(Sub(s) s.CheckBox2.Checked = True)
