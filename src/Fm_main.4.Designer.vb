@@ -1,4 +1,0 @@
-Partial Class Fm_main
-    Inherits System.Windows.Forms.Form
-
-End Class
