@@ -496,7 +496,7 @@ L0:     Debug.Print("Error! ")
         Return
     End Sub
 
-    Private Sub Button5_Click_1(sender As System.Object, e As System.EventArgs) Handles Button5.Click
+    Private Sub Button5_Click(sender As System.Object, e As System.EventArgs) Handles Button5.Click
 
     End Sub
 

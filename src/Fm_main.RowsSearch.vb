@@ -305,7 +305,7 @@ err_end:
         Debug.Print("Error! ")
 
     End Sub
-    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RB_serch.CheckedChanged
+    Private Sub RB_serch_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RB_serch.CheckedChanged
 
         enabled_ex()
         RB_dadd.Checked = False

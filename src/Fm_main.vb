@@ -499,7 +499,7 @@ ErrorHandler:
   End Sub
 
 
-  Private Sub Button5_Click(sender As System.Object, e As System.EventArgs) Handles B_csvout.Click
+  Private Sub B_csvout_Click(sender As System.Object, e As System.EventArgs) Handles B_csvout.Click
     On Error GoTo ErrorHandler
 
     Call csv_fn_make()
@@ -512,7 +512,7 @@ ErrorHandler:
 
     Exit Sub
 ErrorHandler:
-    Debug.Print("Error! Button5")
+    Debug.Print("Error! B_csvout_Click")
   End Sub
 
 End Class
