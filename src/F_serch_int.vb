@@ -14,17 +14,17 @@ Public Class F_serch_int
         Me.TopMost = True
 
         Dim cx As Integer
-        Dim aa As String
+        Dim tmp As String
 
         ' Shows 100 rows, one per int_dx entry. Blank entries become a space, so row i stays entry
         ' i.
         For cx = 0 To 99
             If int_dx(cx) = "" Then
-                aa = " "
+                tmp = " "
             Else
-                aa = int_dx(cx)
+                tmp = int_dx(cx)
             End If
-            ListBox1.Items.Add(aa)
+            ListBox1.Items.Add(tmp)
         Next
 
         Exit Sub

@@ -8,15 +8,15 @@ Partial Public Class Fm_main
 
         csv_fn_make()
         If excelb_openchk() Then
-            Dim qtx404 As String
-            qtx404 = "既に検索結果ファイルが開いています。" & vbNewLine _
+            Dim msgc As String
+            msgc = "既に検索結果ファイルが開いています。" & vbNewLine _
                    & "このメッセージを表示したまま、ファイルを閉じる、または名前を変えて保存して下さい。" & vbNewLine _
                    & "閉じてOKをクリックして下さい。" & vbNewLine _
                    & csv_fn & vbNewLine & vbNewLine _
                    & "検索結果ファイルを開くことを中止するには、キャンセルして下さい。"
 
             ' DefaultButton2 makes Cancel the default, so pressing Enter aborts the export.
-            If MsgBox(qtx404, MsgBoxStyle.OkCancel Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, "確認") = MsgBoxResult.Cancel Then
+            If MsgBox(msgc, MsgBoxStyle.OkCancel Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, "確認") = MsgBoxResult.Cancel Then
                 Exit Sub
             End If
         End If

@@ -23,22 +23,22 @@ Partial Class Fm_main
         database_acf = True
     End Sub
     Sub serch_all_o()
-        Dim kai As Boolean
+        Dim Cancel1 As Boolean
         On Error GoTo L0
-        Dim rese As String
-        Dim tekst As String
+        Dim vstr As String
+        Dim stx As String
         Dim md_count As Integer
-        tekst = "データ出力件数指定" & Environment.NewLine & "最後から出力するデータ件数を指定して下さい。" & Environment.NewLine & "指定しない場合は、10件出力となります。"
-        rese = exact_inputbox(tekst, "", 2, kai)
+        stx = "データ出力件数指定" & Environment.NewLine & "最後から出力するデータ件数を指定して下さい。" & Environment.NewLine & "指定しない場合は、10件出力となります。"
+        vstr = exact_inputbox(stx, "", 2, Cancel1)
 
 
-        If kai Then
+        If Cancel1 Then
             md_count = 0
         Else
             Dim da2 As Boolean
-            da2 = M_chk.Validation.IsNumeric(rese)
+            da2 = M_chk.Validation.IsNumeric(vstr)
             If da2 Then
-                md_count = Integer.Parse(rese)
+                md_count = Integer.Parse(vstr)
             Else
                 md_count = 0
             End If
@@ -139,16 +139,16 @@ L0:     Debug.Print("Error! ")
         If table_rowm = 0 Then
             Exit Sub
         End If
-        Dim zsa As Boolean
-        Dim zsb As String
-        Dim zsc As Boolean
-        Dim sff As String
+        Dim path_f As Boolean
+        Dim ext As String
+        Dim image_f As Boolean
+        Dim path_d As String
         Dim old_image As Image = Panel1.BackgroundImage
         For Each CellE As DataGridViewCell In DataGridView1.SelectedCells
             If IsDBNull(DataGridView1.CurrentCell.Value) Then
                 Exit Sub
             End If
-            sff = DataGridView1.CurrentCell.Value
+            path_d = DataGridView1.CurrentCell.Value
             Dim pattern As String
 
             pattern = New String(System.IO.Path.GetInvalidFileNameChars())
@@ -161,33 +161,33 @@ L0:     Debug.Print("Error! ")
             pattern = String.Format("^(?:[a-z]:|{1})(?:{1}[^{0}]+)+$",
                 pattern, sep)
 
-            If System.Text.RegularExpressions.Regex.IsMatch(sff, pattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
-                zsa = True
+            If System.Text.RegularExpressions.Regex.IsMatch(path_d, pattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+                path_f = True
 
             Else
-                zsa = False
+                path_f = False
             End If
-            If zsa Then
-                If sff <> image_memo Then
+            If path_f Then
+                If path_d <> image_memo Then
                     ' Set first, so that a file that does not load is not tried again at each tick.
-                    image_memo = sff
-                    zsb = System.IO.Path.GetExtension(sff)
-                    zsb = zsb.ToLower
+                    image_memo = path_d
+                    ext = System.IO.Path.GetExtension(path_d)
+                    ext = ext.ToLower
 
-                    zsc = False
-                    If zsb = ".bmp" Then zsc = True
-                    If zsb = ".gif" Then zsc = True
-                    If zsb = ".jpg" Then zsc = True
-                    If zsb = ".jpeg" Then zsc = True
-                    If zsb = ".jpe" Then zsc = True
-                    If zsb = ".tif" Then zsc = True
-                    If zsb = ".tiff" Then zsc = True
-                    If zsb = ".png" Then zsc = True
-                    If zsb = ".pdf" Then zsc = True
+                    image_f = False
+                    If ext = ".bmp" Then image_f = True
+                    If ext = ".gif" Then image_f = True
+                    If ext = ".jpg" Then image_f = True
+                    If ext = ".jpeg" Then image_f = True
+                    If ext = ".jpe" Then image_f = True
+                    If ext = ".tif" Then image_f = True
+                    If ext = ".tiff" Then image_f = True
+                    If ext = ".png" Then image_f = True
+                    If ext = ".pdf" Then image_f = True
 
-                    If zsc And System.IO.File.Exists(sff) Then
+                    If image_f And System.IO.File.Exists(path_d) Then
                         Me.Panel1.BackgroundImageLayout = ImageLayout.Zoom
-                        Panel1.BackgroundImage = System.Drawing.Image.FromFile(sff)
+                        Panel1.BackgroundImage = System.Drawing.Image.FromFile(path_d)
                     Else
                         Panel1.BackgroundImage = Nothing
                     End If
@@ -198,7 +198,7 @@ L0:     Debug.Print("Error! ")
                 Panel1.BackgroundImage = Nothing
 
             End If
-            image_memo = sff
+            image_memo = path_d
             Exit For
         Next
         If old_image IsNot Nothing AndAlso old_image IsNot Panel1.BackgroundImage Then old_image.Dispose()
@@ -210,9 +210,9 @@ L0:     Debug.Print("Error! ")
         On Error GoTo L0
 
         CB_columnf.Items.Clear()
-        Dim tea As Integer
-        For tea = 0 To 50
-            CB_columnf.Items.Add(tea)
+        Dim i As Integer
+        For i = 0 To 50
+            CB_columnf.Items.Add(i)
         Next
         CB_columnf.SelectedIndex = retu_kotein
         Return
@@ -241,9 +241,9 @@ L0:     Debug.Print("Error! ")
             Exit Sub
         End If
 
-        Dim aza As String
-        aza = sql_ex_memo.ToLower
-        If aza.IndexOf("select") = -1 Then
+        Dim tmp As String
+        tmp = sql_ex_memo.ToLower
+        If tmp.IndexOf("select") = -1 Then
             Exit Sub
         End If
 
@@ -259,9 +259,9 @@ L0:     Debug.Print("Error! ")
             Exit Sub
         End If
 
-        Dim aza As String
-        aza = sql_ex_memo.ToLower
-        If aza.IndexOf("select") = -1 Then
+        Dim tmp As String
+        tmp = sql_ex_memo.ToLower
+        If tmp.IndexOf("select") = -1 Then
             Exit Sub
         End If
         DataGridView1.DataSource = Nothing
@@ -335,23 +335,23 @@ L0:     Debug.Print("Error! ")
     End Sub
 
     Sub before_sex(ByVal msg_f As Boolean)
-        Dim aza As String
+        Dim tmp As String
 
         On Error GoTo L0
         If sql_ex_memo = "" Then
             Exit Sub
         End If
-        aza = sql_ex_memo.ToLower
-        If aza.IndexOf("select") = -1 Then
-            aza = "前回実行したSQL文は、select文ではありませんので、" & Environment.NewLine & "実行出来ません。"
-            Exact_msgc("", aza, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
+        tmp = sql_ex_memo.ToLower
+        If tmp.IndexOf("select") = -1 Then
+            tmp = "前回実行したSQL文は、select文ではありませんので、" & Environment.NewLine & "実行出来ません。"
+            Exact_msgc("", tmp, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
             Exit Sub
         End If
 
         If msg_f Then
-            aza = "前回実行したSQL文は、" & Environment.NewLine & sql_ex_memo & Environment.NewLine & "です。" & Environment.NewLine & "実行しますか？"
+            tmp = "前回実行したSQL文は、" & Environment.NewLine & sql_ex_memo & Environment.NewLine & "です。" & Environment.NewLine & "実行しますか？"
 
-            Exact_msgc("", aza, 2, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
+            Exact_msgc("", tmp, 2, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
             If clpbn = 1 Then
                 sub_serch()
             End If
@@ -471,19 +471,19 @@ L0:     Debug.Print("Error! ")
 L0:     Debug.Print("Error! ")
     End Sub
     Sub select_rawget()
-        Dim eft2 As Integer
-        Dim aztw(100000) As Integer
-        Dim azwt As DataGridViewRow
+        Dim icnt As Integer
+        Dim sel_rows(100000) As Integer
+        Dim sel_row As DataGridViewRow
 
-        For Each azwt In DataGridView1.SelectedRows
-            Console.WriteLine(azwt.Index)
-            aztw(eft2) = azwt.Index + 1
-            eft2 = eft2 + 1
+        For Each sel_row In DataGridView1.SelectedRows
+            Console.WriteLine(sel_row.Index)
+            sel_rows(icnt) = sel_row.Index + 1
+            icnt = icnt + 1
         Next
 
-        Dim inList As New ArrayList(aztw.Length)
+        Dim inList As New ArrayList(sel_rows.Length)
         Dim val As Integer
-        For Each val In aztw
+        For Each val In sel_rows
             If Not inList.Contains(val) Then
                 inList.Add(val)
             End If

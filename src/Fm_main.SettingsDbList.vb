@@ -263,12 +263,12 @@ Err_:
 
         '列幅変更col
 
-        Dim adel As Integer
+        Dim auto_fit_num As Integer
 
         ' Assigning the Double to an Integer rounds: a longest entry of 10 characters gives 61.
-        adel = max_mojisu_get(CB_column.SelectedIndex) * 6.1
+        auto_fit_num = max_mojisu_get(CB_column.SelectedIndex) * 6.1
 
-        Call width_dget(adel)
+        Call width_dget(auto_fit_num)
         '1文字0.61cm
         '10mm　19
 
@@ -527,8 +527,8 @@ Err_:
         On Error GoTo Err_
 
         Dim myP As String
-        Dim ing As String
-        Dim ing2 As String
+        Dim sel_path As String
+        Dim tmp As String
 
         myP = MAIN.db_now_path
 
@@ -544,13 +544,13 @@ Err_:
 
         DataGridView1.DataSource = Nothing
 
-        ing = MAIN.coml(LB_com.SelectedIndex, 1)
+        sel_path = MAIN.coml(LB_com.SelectedIndex, 1)
 
-        If File.Exists(ing) = False Then
+        If File.Exists(sel_path) = False Then
 
-            ing2 = "選択されたデータベースは存在しません。" & Environment.NewLine & Environment.NewLine & "現在選択されているデータベースファイル名は、" & Environment.NewLine & ing & Environment.NewLine & "です。" & Environment.NewLine & "このデータベースを作成しますか？"
+            tmp = "選択されたデータベースは存在しません。" & Environment.NewLine & Environment.NewLine & "現在選択されているデータベースファイル名は、" & Environment.NewLine & sel_path & Environment.NewLine & "です。" & Environment.NewLine & "このデータベースを作成しますか？"
 
-            Call z_M_msgb.Exact_msgc("", ing2, 1, False, False, z_M_msgb.Exact_mbs, 0, "", "", "", z_M_msgb.clpbn, z_M_msgb.clk)
+            Call z_M_msgb.Exact_msgc("", tmp, 1, False, False, z_M_msgb.Exact_mbs, 0, "", "", "", z_M_msgb.clpbn, z_M_msgb.clk)
             ' This branch reads clpbn, not Exact_msg, to learn which button was pressed.
             If z_M_msgb.clpbn = 2 Then
 
@@ -558,7 +558,7 @@ Err_:
             End If
 
 
-            If MAIN.database_make(ing) Then
+            If MAIN.database_make(sel_path) Then
 
             Else
 
@@ -573,9 +573,9 @@ Err_:
 
         MAIN.retable()
 
-        ing2 = MAIN.coml(LB_com.SelectedIndex, 1)
+        tmp = MAIN.coml(LB_com.SelectedIndex, 1)
         ' The chosen path is saved so it is used again at the next start.
-        FM_inifile.put_sql_ini("L_dbm_path", ing2)
+        FM_inifile.put_sql_ini("L_dbm_path", tmp)
         MAIN.dbpath_ok_set(False)
 
         MAIN.cc_fchk()
@@ -821,7 +821,7 @@ Err_:
 
         On Error GoTo Err_
 
-        Dim nobi As String
+        Dim ini_val As String
         Dim Value As String
         Dim co_n As Integer
 
@@ -830,14 +830,14 @@ Err_:
 
             ' The key is the database path plus "_1_" and the slot number, so each database keeps
             ' its own 100 entries.
-            nobi = FM_inifile.get_sql_serch(MAIN.db_now_path & "_1_" & co_n)
+            ini_val = FM_inifile.get_sql_serch(MAIN.db_now_path & "_1_" & co_n)
 
 
-            If nobi = "" Then
+            If ini_val = "" Then
                 ' Missing entries become a single space, so every slot holds a non-empty string.
                 Value = " "
             Else
-                Value = nobi
+                Value = ini_val
             End If
 
             MAIN.LB_serchd1(co_n) = Value
@@ -854,7 +854,7 @@ Err_:
 
         On Error GoTo Err_
 
-        Dim nobi As String
+        Dim ini_val As String
         Dim Value As String
         Dim co_n As Integer
 
@@ -862,13 +862,13 @@ Err_:
         For co_n = 0 To 99
 
             ' Same as get_serch_inid1, with "_2_" keys filling LB_serchd2.
-            nobi = FM_inifile.get_sql_serch(MAIN.db_now_path & "_2_" & co_n)
+            ini_val = FM_inifile.get_sql_serch(MAIN.db_now_path & "_2_" & co_n)
 
 
-            If nobi = "" Then
+            If ini_val = "" Then
                 Value = " "
             Else
-                Value = nobi
+                Value = ini_val
             End If
 
             MAIN.LB_serchd2(co_n) = Value
@@ -885,7 +885,7 @@ Err_:
 
         On Error GoTo Err_
 
-        Dim nobi As String
+        Dim ini_val As String
         Dim Value As String
         Dim co_n As Integer
 
@@ -893,13 +893,13 @@ Err_:
         For co_n = 0 To 99
 
             ' Same as get_serch_inid1, with "_0_" keys filling LB_serchd.
-            nobi = FM_inifile.get_sql_serch(MAIN.db_now_path & "_0_" & co_n)
+            ini_val = FM_inifile.get_sql_serch(MAIN.db_now_path & "_0_" & co_n)
 
 
-            If nobi = "" Then
+            If ini_val = "" Then
                 Value = " "
             Else
-                Value = nobi
+                Value = ini_val
             End If
 
             MAIN.LB_serchd(co_n) = Value

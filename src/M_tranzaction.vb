@@ -34,24 +34,24 @@ Module M_tranzaction
         Loop While tc_n <= 10
         ' The message is shown only when all attempts failed and msg_f asks for it.
         If BeginT_ori = False And msg_f = True Then
-            Dim ssss = "現在データベースビジーです。(リトライエラー)" & Environment.NewLine & "しばらく待ってから、再実行して下さい。" & Environment.NewLine & Environment.NewLine & "【" & db_now_path & "】"
-            Exact_msgc("", ssss, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
+            Dim msg = "現在データベースビジーです。(リトライエラー)" & Environment.NewLine & "しばらく待ってから、再実行して下さい。" & Environment.NewLine & Environment.NewLine & "【" & db_now_path & "】"
+            Exact_msgc("", msg, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
         End If
     End Function
 
     Public Function ts_stchk(msg_f As Boolean, secc As Boolean)
-        Dim n5 As String = ""
+        Dim ts_names As String = ""
         On Error GoTo L0
         ' Every file in the folder tree counts as a marker, whatever its name.
         ts_files = System.IO.Directory.GetFiles(db_tsf(), "*", System.IO.SearchOption.AllDirectories)
-        Dim s4 As String
+        Dim tmp As String
         ' And binds tighter than Or, so this means the folder is empty, or secc is set and it
         ' holds exactly one file.
         If UBound(ts_files) = -1 Or secc And UBound(ts_files) = 0 Then
             ts_stchk = True
             If msg_f Then
-                s4 = "アクセス中のパソコンはありません。"
-                Exact_msgc("", s4, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
+                tmp = "アクセス中のパソコンはありません。"
+                Exact_msgc("", tmp, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
             End If
         Else
             If secc And Not UBound(ts_files) = 0 Then
@@ -60,25 +60,25 @@ Module M_tranzaction
             ' While listing the markers, a dialog offers to delete this PC's own marker if it
             ' finds one.
             For ts = 0 To UBound(ts_files)
-                s4 = IO.Path.GetFileName(ts_files(ts))
-                If Net.Dns.GetHostName & ".ts" = s4 Then
-                    s4 = "既にデータベースにアクセス中です。" & Environment.NewLine & Environment.NewLine & "データベースアクセス異常である場合は、取り消し要求が可能です。" & Environment.NewLine & "取り消しますか？"
-                    Exact_msgc("", s4, 2, False, False, True, 0, "", "", "", clpbn, clk)
+                tmp = IO.Path.GetFileName(ts_files(ts))
+                If Net.Dns.GetHostName & ".ts" = tmp Then
+                    tmp = "既にデータベースにアクセス中です。" & Environment.NewLine & Environment.NewLine & "データベースアクセス異常である場合は、取り消し要求が可能です。" & Environment.NewLine & "取り消しますか？"
+                    Exact_msgc("", tmp, 2, False, False, True, 0, "", "", "", clpbn, clk)
                     If clpbn = 1 Then
-                        s4 = "注意！" & Environment.NewLine & "データベースアクセスに時間のかかる様な処理中の場合は、" & Environment.NewLine & Environment.NewLine & "他のクライアントにもアクセス影響が出る可能性があります。" & Environment.NewLine & "取り消しますか？"
-                        Exact_msgc("", s4, 2, False, False, True, 0, "", "", "", clpbn, clk)
+                        tmp = "注意！" & Environment.NewLine & "データベースアクセスに時間のかかる様な処理中の場合は、" & Environment.NewLine & Environment.NewLine & "他のクライアントにもアクセス影響が出る可能性があります。" & Environment.NewLine & "取り消しますか？"
+                        Exact_msgc("", tmp, 2, False, False, True, 0, "", "", "", clpbn, clk)
                         If clpbn = 1 Then
                             TransactC_ori()
                             Exact_msgc("", "取り消しました。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
                         End If
                     End If
                 End If
-                s4 = IO.Path.GetFileNameWithoutExtension(ts_files(ts))
-                n5 = n5 & "【" & s4 & "】" & Environment.NewLine
+                tmp = IO.Path.GetFileNameWithoutExtension(ts_files(ts))
+                ts_names = ts_names & "【" & tmp & "】" & Environment.NewLine
             Next
             If msg_f Then
-                Exact_msgc("", "以下のパソコンが、データベースにアクセス中です。" & Environment.NewLine & Environment.NewLine & n5 & Environment.NewLine & "アクセス異常時は、基本的に該当パソコンからアクセスの取り消し作業を行って下さい。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
-                Exact_msgc("", "該当パソコンから取り消し作業が出来ない場合は、" & Environment.NewLine & Environment.NewLine & n5 & Environment.NewLine & "本操作で取り消しを行う事が出来ます。取り消ししますか？", 2, False, False, True, 0, "", "", "", clpbn, clk)
+                Exact_msgc("", "以下のパソコンが、データベースにアクセス中です。" & Environment.NewLine & Environment.NewLine & ts_names & Environment.NewLine & "アクセス異常時は、基本的に該当パソコンからアクセスの取り消し作業を行って下さい。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
+                Exact_msgc("", "該当パソコンから取り消し作業が出来ない場合は、" & Environment.NewLine & Environment.NewLine & ts_names & Environment.NewLine & "本操作で取り消しを行う事が出来ます。取り消ししますか？", 2, False, False, True, 0, "", "", "", clpbn, clk)
                 If clpbn = 1 Then
                     ' Every listed marker is deleted.
                     For Each ts_file In ts_files
