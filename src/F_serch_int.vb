@@ -18,7 +18,7 @@ Public Class F_serch_int
 
         ' Shows 100 rows, one per int_dx entry. Blank entries become a space, so row i stays entry
         ' i.
-        For cx = 0 To 99
+        For cx = 0 To max_columns
             If int_dx(cx) = "" Then
                 tmp = " "
             Else

@@ -519,7 +519,7 @@ L0:     Debug.Print("Error! ")
         get_serch_inid2()
         colom_lbsput_d2()
         enabled_ex()
-        ReDim LB_colxd(99)
+        ReDim LB_colxd(max_columns)
         T_serch_b.Enabled = True
         LB_col.DrawMode = DrawMode.OwnerDrawFixed
         LB_colx.DrawMode = DrawMode.OwnerDrawFixed
@@ -562,7 +562,7 @@ L0:     Debug.Print("Error! ")
         On Error GoTo L0
         Dim ot As String
         CB_column.Items.Clear()
-        For nn = 0 To 99
+        For nn = 0 To max_columns
             ot = col_name(nn)
 
             If ot = "" Then
@@ -598,7 +598,7 @@ L0:     Debug.Print("Error! ")
         On Error GoTo L0
         Dim ot As String
         CB_inputchk.Items.Clear()
-        For nn = 0 To 99
+        For nn = 0 To max_columns
             ot = col_name(nn)
 
             If ot = "" Then

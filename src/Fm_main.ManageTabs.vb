@@ -49,7 +49,7 @@ Partial Public Class Fm_main
                             sub_serch()
                             ' Resets the edit values to 100 empty slots (0 to 99) after the
                             ' reload, so stale edits are not shown against the new data.
-                            ReDim LB_colxd(99)
+                            ReDim LB_colxd(max_columns)
                             colom_lbxput()
                             database_acf = True
                             Return
@@ -96,8 +96,8 @@ ErrorHandler:
 
         ' Compares the 100 snapshot slots (0 to 99) with LB_colxdn. A slot holding a single space
         ' is skipped, and the first mismatch returns False so the write is refused. Both arrays
-        ' need at least 100 entries, as ReDim LB_colxd(99) gives.
-        For i As Integer = 0 To 99
+        ' need at least 100 entries, as ReDim LB_colxd(max_columns) gives.
+        For i As Integer = 0 To max_columns
             If LB_colxdm(i) = " " Then
 
             Else

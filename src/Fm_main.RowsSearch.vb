@@ -294,7 +294,7 @@ err_end:
 
         ' Resets all 100 field values so the next row starts empty. This is skipped when the user
         ' keeps the values to edit and add another row.
-        LB_colxd = New String(99) {} '初期化
+        LB_colxd = New String(max_columns) {} '初期化
 
         Call colom_lbxput()
         database_acf = True
@@ -318,7 +318,7 @@ err_end:
         Dim i As Integer
 
         On Error GoTo err_end
-        For i = 0 To 99
+        For i = 0 To max_columns
             LB_serchd(i) = ""
             LB_serchd1(i) = ""
             LB_serchd2(i) = ""
@@ -465,7 +465,7 @@ err_end:
         Dim stx As String
         On Error GoTo err_end
         LB_serch_d1.Items.Clear()
-        For cc = 0 To 99
+        For cc = 0 To max_columns
             If LB_serchd1(cc) = "" Then
                 stx = " "
             Else
@@ -488,7 +488,7 @@ err_end:
         Dim stx As String
         On Error GoTo err_end
         LB_serch_d2.Items.Clear()
-        For cc = 0 To 99
+        For cc = 0 To max_columns
             If LB_serchd2(cc) = "" Then
                 stx = " "
             Else
@@ -556,7 +556,7 @@ err_end:
 
         Dim bno As Boolean
         serch_start_chk = True
-        For i = 0 To 99 'サブ検索チェック
+        For i = 0 To max_columns 'サブ検索チェック
             ' " " is the placeholder that colom_lbsput_d1 and colom_lbsput_d2 put in empty slots,
             ' so these tests assume exactly those lists.
             If LB_serch_d1.Items(i) <> " " Then

@@ -631,7 +631,7 @@ Err_:
 
         ' All 100 column names must be set; the first empty one marks the database as old, shows
         ' the version-up controls and clears the selection.
-        For co_n = 0 To 99
+        For co_n = 0 To max_columns
 
             If MAIN.col_name(co_n) = "" Then
 
@@ -826,7 +826,7 @@ Err_:
         Dim co_n As Integer
 
 
-        For co_n = 0 To 99
+        For co_n = 0 To max_columns
 
             ' The key is the database path plus "_1_" and the slot number, so each database keeps
             ' its own 100 entries.
@@ -859,7 +859,7 @@ Err_:
         Dim co_n As Integer
 
 
-        For co_n = 0 To 99
+        For co_n = 0 To max_columns
 
             ' Same as get_serch_inid1, with "_2_" keys filling LB_serchd2.
             ini_val = FM_inifile.get_sql_serch(MAIN.db_now_path & "_2_" & co_n)
@@ -890,7 +890,7 @@ Err_:
         Dim co_n As Integer
 
 
-        For co_n = 0 To 99
+        For co_n = 0 To max_columns
 
             ' Same as get_serch_inid1, with "_0_" keys filling LB_serchd.
             ini_val = FM_inifile.get_sql_serch(MAIN.db_now_path & "_0_" & co_n)

@@ -1029,7 +1029,7 @@ L0:
             idcn = max_columns
         Else
             ix_coli = 0
-            idcn = 98
+            idcn = max_columns - 1
         End If
 
         Conn.ConnectionString = "Version=3;Data Source=" _

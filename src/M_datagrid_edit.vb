@@ -11,7 +11,7 @@ Module M_datagrid_edit
     ''' </summary>
     Sub now_data_get_dg(ByVal tmp_n As Integer)
         Dim col_c As Integer = 0
-        For col_c = 0 To 99
+        For col_c = 0 To max_columns
             Try
                 Dim str As String = Fm_main.DataGridView1.Item(col_c, tmp_n - 1).Value
                 ' " " is the marker that the SQL builders below turn into NULL.
@@ -47,7 +47,7 @@ Module M_datagrid_edit
             End If
             str = str & col_name(ii) & "=" & qt & ","
             ii = ii + 1
-        Loop Until ii > 98
+        Loop Until ii > max_columns - 1
 
         If LB_colxd_dg(ii) = " " Then
             qt = "NULL"
@@ -82,7 +82,7 @@ ErrHandler:
             End If
             str = str & qt & ","
             ii = ii + 1
-        Loop Until ii > 98
+        Loop Until ii > max_columns - 1
 
         If LB_colxd_dg(ii) = " " Then
             qt = "NULL"
@@ -113,7 +113,7 @@ ErrHandler:
                 str = str & col_name(ii) & "=" & qt & ","
             End If
             ii = ii + 1
-        Loop Until ii > 98
+        Loop Until ii > max_columns - 1
 
         If LB_colxd_dg(ii) = " " Then
             qt = "NULL"
@@ -137,7 +137,7 @@ ErrHandler:
         Dim str As Object
         str = False
 
-        For ii As Integer = di To 99
+        For ii As Integer = di To max_columns
             If LB_colxd_dg(ii) = " " Then
             Else : Return True
             End If

@@ -13,7 +13,7 @@ Module M_db_vup
     ''' </summary>
     Sub column_add(ByVal dbpath As String)
         ' 100 slots, indexes 0 to 99, one per column name.
-        ReDim col_name_add(99)
+        ReDim col_name_add(max_columns)
         db_now_path_add = dbpath
         col_dread_add()
 
@@ -51,7 +51,7 @@ Module M_db_vup
 
             End If
             i = i + 1
-        Loop Until i > 99
+        Loop Until i > max_columns
 
         If tf = False Then
 
@@ -138,7 +138,7 @@ Module M_db_vup
                         ' back.
                         cm.ExecuteNonQuery()
                         i = i + 1
-                    Loop Until i > 99
+                    Loop Until i > max_columns
                     tran.Commit()
                     SQL_CMD_add = True
 
