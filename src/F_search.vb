@@ -104,7 +104,6 @@ MEET:
         Dim wd As Integer = 200
         Dim he As Integer = 19
         Dim n1 As Integer
-        Dim ic As Integer
         Dim fx As Integer
 
 

@@ -174,7 +174,6 @@ L0:
     Public Sub csv_save_memo(ByVal csvPath As String, ByVal msg_f As Boolean)
         Dim dtm As DataTable = CType(DataGridView1.DataSource, DataTable)
 
-        Dim Sys_p As Process = Process.GetCurrentProcess
         'ヘッダーのCaptionを列名に使用する
         'NULLは空白にする
         '一応列名もエスケープ
@@ -278,10 +277,6 @@ L0:
         On Error GoTo L0
         Dim myProcesses() As Process = Process.GetProcessesByName("Excel")
 
-        Dim fn As String
-        Dim www As String
-        fn = "AAA.xls"
-        www = "Microsoft Excel - " & fn
         ' Only the first Excel process returned is activated. Any failure to activate ends in L0.
         For Each myProcess As Process In myProcesses
             AppActivate(myProcess.MainWindowTitle)

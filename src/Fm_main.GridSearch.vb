@@ -56,7 +56,6 @@ L0:     Debug.Print("Error! ")
     End Sub
     Function sjyoken_make()
         On Error GoTo L0
-        Dim z_o_t As Boolean
         Dim wo As Integer
         Dim wp As String
         sjyoken_make = " "
@@ -67,7 +66,6 @@ L0:     Debug.Print("Error! ")
                 wp = " " & col_name(wo) & " like '%" & B_searchw.Text.Replace("'", "''") & "%'"
             End If
             sjyoken_make = sjyoken_make & wp & " or "
-            z_o_t = True
         Next
         If CB_eq.Checked Then
             wp = " " & col_name(wo) & "='" & B_searchw.Text.Replace("'", "''") & "'"

@@ -344,7 +344,6 @@ err_end:
         Debug.Print("Error! ")
     End Sub
     Function d_serch_d1(ByVal sel_n As Integer, ByVal t_st As String)
-        Dim stx As String 'プロンプト用
         Dim Cancel1 As Boolean
         Dim vstr, vstr_d1 As String
         On Error GoTo err_end
@@ -400,7 +399,6 @@ err_end:
         Return d_serch_d1
     End Function
     Function d_serch_d2(ByVal sel_n As Integer, ByVal t_st As String)
-        Dim stx As String 'プロンプト用
         Dim Cancel1 As Boolean
         Dim vstr, vstr_d2 As String
         On Error GoTo err_end

@@ -88,9 +88,6 @@ Partial Public Class Fm_main
     ''バックアップ初期ディレクトリ取得
     sys_path_ac = Application.StartupPath & "\sys"
 
-    ''タイトルバーにバージョンを表示する
-    Dim verInfo As System.Version = My.Application.Info.Version
-
     Me.WindowState = FormWindowState.Maximized
 
 
@@ -242,8 +239,6 @@ ErrorHandler:
   End Sub
   Public Sub syoki_data_hyouji()
     On Error GoTo ErrorHandler
-
-    Dim def_sql As String = String.Empty
 
     ' If TB_ini_kensu is not numeric, Integer.Parse throws, nothing is displayed and
     ' auto_dbput_one is left unchanged.

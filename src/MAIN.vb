@@ -524,7 +524,6 @@ L0:
         Dim Conn As SQLiteConnection
         Dim TX As SQLiteTransaction
         Dim MSG As String
-        Dim dirp As System.IO.DirectoryInfo
 
         If System.IO.File.Exists(db_path) = True Then
             MsgBox("既に　" & db_path & "　は存在します。")
@@ -543,7 +542,7 @@ L0:
                 Exit Function
             End If
 
-            dirp = System.IO.Directory.CreateDirectory(db_ini_path1)
+            System.IO.Directory.CreateDirectory(db_ini_path1)
         End If
 
 
@@ -712,7 +711,6 @@ L0:
     End Function
 
     Public Function rec_add()
-        Dim Sql_N As String
         Dim icnt As Integer
         Dim tmp As String
 
@@ -745,7 +743,6 @@ L0:
     End Function
 
     Public Function rec_addi() As String
-        Dim Sql_N As String
         Dim icnt As Integer
         Dim tmp As String
 
@@ -782,7 +779,7 @@ L0:
     Public Function data_edit_code()
 
         Dim icnt As Integer
-        Dim tmp, tmp1 As String
+        Dim tmp As String
 
         On Error GoTo L0
 
@@ -811,7 +808,6 @@ L0:
 
     Public Function endd_chk(ByVal di As Integer)
         Dim i As Integer
-        Dim tmp1 As Boolean
 
         On Error GoTo L0
 
@@ -832,8 +828,6 @@ L0:
         Dim Cmd As SQLiteCommand
         Dim SqlDataReader As SQLiteDataReader
         Dim Conn As SQLiteConnection
-        Dim Dt As New DataTable()
-        Dim dataadapter As SQLiteDataAdapter
         Dim icnt As Integer
         Dim tx As SQLiteTransaction
 
@@ -972,10 +966,9 @@ L0:
         Dim Cmd As SQLiteCommand
         Dim Conn As SQLiteConnection
         Dim tx As SQLiteTransaction
-        Dim i, jx, ix, icnt, idx, idcn As Integer
+        Dim ix, idx, idcn As Integer
         Dim Sql_N, tmp As String
-        Dim tmpcl As Boolean
-        Dim tmpc, chk_t As String
+        Dim tmpc As String
         Dim ix_col, ix_colstart, ix_coli As Integer
 
         If db_now_path = "" Then
@@ -1102,9 +1095,8 @@ L0:
         Debug.Print("Error! ")
     End Sub
     Public Function ip_col_chk()
-        Dim ix, idx, idcn As Integer
+        Dim ix, idx As Integer
         Dim msgc As String
-        Dim chk_t As String
         Dim chk_yn As Boolean
 
         ip_col_chk = True
@@ -1157,7 +1149,7 @@ L0:
     End Function
 
     Public Function cchk_fbackup(ByVal msg_f As Boolean)
-        Dim msgc, msgc1, fn_n, fph, bak_fph As String
+        Dim msgc, fph, bak_fph As String
 
         On Error GoTo L0
 
@@ -1510,7 +1502,6 @@ L0:
     Public Sub now_data_get()
         Dim tmp As String
         Dim i, row_no As Integer
-        Dim p_p As DataGridViewCell
 
         ReDim LB_colxd(max_columns)
 
@@ -1716,23 +1707,16 @@ L0:
 
     End Function
     Public Function kobetu_get(ByVal DataReader) As Object
-        Dim tmp As String
         Dim idc As Integer
-        Dim dx As String
 
         kobetu_get = ""
 
         On Error GoTo L0
         For idc = 0 To max_columns - 1
-            dx = idc.ToString
-            tmp = "FD" & dx.PadLeft(3, "0"c)
-
             raw_d(idc) = DataReader.Item(col_name(idc)).ToString
 
         Next idc
 
-        dx = idc.ToString
-        tmp = "FD" & dx.PadLeft(3, "0"c)
         raw_d(idc) = DataReader.Item(col_name(idc)).ToString
         Exit Function
 L0:
@@ -1895,7 +1879,7 @@ L0:
 
         On Error GoTo L0
 
-        Dim m_db_path, tmp_path As String
+        Dim m_db_path As String
         m_db_path = System.IO.Path.GetDirectoryName(db_now_path)
         Dim fileinfo() As String = System.IO.Directory.GetFiles _
             (m_db_path & "\" & dbback_fn(), "*", System.IO.SearchOption.AllDirectories)

@@ -14,8 +14,6 @@ Module M_EMenu_chk
         Dim ps As System.Diagnostics.Process() =
             System.Diagnostics.Process.GetProcesses()
 
-        Dim fileName As String = String.Empty
-
         For Each p As System.Diagnostics.Process In ps
 
             If p.ProcessName = "Exact_mas" Then

@@ -39,10 +39,8 @@ Module M_csv
             .TrimWhiteSpace = True '空白を除去するか
             Dim cur_fields() As String
             Dim s_fields() As String
-            Dim c_plus As Integer
             Do While Not .EndOfData
                 cur_fields = .ReadFields()
-                c_plus = cmax - UBound(cur_fields)
                 ' A fresh array is needed for each row because csvRecords keeps the reference.
                 ' Reusing one array would make every stored row the same data.
                 ReDim s_fields(cmax)
@@ -87,14 +85,11 @@ L0:
             .HasFieldsEnclosedInQuotes = True '"で囲まれているか
             .TrimWhiteSpace = True '空白を除去するか
             Dim cur_fields() As String
-            Dim c_plus As Integer
             Do While Not .EndOfData
                 cur_fields = .ReadFields()
                 If UBound(cur_fields) > cmax Then
                     cmax = UBound(cur_fields)
                 End If
-
-                c_plus = c_plus + 1
             Loop
             .Close()
         End With

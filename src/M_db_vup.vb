@@ -65,7 +65,6 @@ Module M_db_vup
     End Function
 
     Sub col_dread_add()
-        Dim dt As New System.Data.DataTable
         'データベースを開く
         Dim cn As System.Data.SQLite.SQLiteConnection = New SQLiteConnection()
         If System.IO.File.Exists(db_now_path_add) = False Then

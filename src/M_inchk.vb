@@ -30,9 +30,6 @@ Module M_inchk
 
             ' Entries without a DisplayName are skipped.
             If dispName Is Nothing = False Then
-                Dim dispIcon As String = CStr(subKey.GetValue("DisplayIcon"))
-
-                Dim lvi As New ListViewItem
                 msg = msg & dispName & Environment.NewLine
                 If 0 > dispName.IndexOf("Visual Studio 201") Then
                 Else : rn_tf = True

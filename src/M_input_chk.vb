@@ -63,7 +63,6 @@ Error1: Debug.Print("Error! ")
 
         Dim i0 As Integer
         Dim no As Integer
-        Dim sr As String()
 
         '''文字種別
         For i0 = 100 To 1000 '登録してある入力データの数
@@ -161,8 +160,6 @@ Error1: Debug.Print("Error! ")
         On Error GoTo Error1
 
         '郵便番号を数値で返す
-        Dim reg As System.Text.RegularExpressions.Regex
-        Dim d As Double
 
         ' ECMAScript makes \d match only ASCII 0-9, so full-width digits fail here.
         If System.Text.RegularExpressions.Regex.IsMatch( _

@@ -248,7 +248,6 @@ error1:
         Dim cs As Integer
 
         ReDim FS_table0_fname(29)
-        Dim DT As New DataTable
         Dim DR As System.Data.SQLite.SQLiteDataReader
 
         Connection = New System.Data.SQLite.SQLiteConnection("Version=3;Data Source=" & s_path & "\" & S_DB & ";New=False;Compress=True;")
@@ -282,7 +281,6 @@ error1:
         On Error GoTo error1
 
         ' コントロールの一覧を取得し、コントロールを検査する
-        Dim ctlParent As Control ' 現在（検査中）の親コントロール
         Dim ctlChild As Control ' 現在（検査中）の子コントロール
         Dim ctlChildFind As Control ' 現在（検査中）の子コントロール内に目的のコントロールがあった場合に設定
         '
