@@ -59,7 +59,6 @@ MEET:
 
     Private Sub B_help_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_help.Click
         On Error GoTo MEET
-        Dim messs As String
 
 
         Dim title As String
@@ -75,9 +74,8 @@ MEET:
         title = title & "  <>　　  違う　　　　　　　　    値２" & Environment.NewLine
         title = title & "  <x<     範囲内（指定値含まず）  値１、値２" & Environment.NewLine
         title = title & "  <=x<=   範囲内（指定値含む）　  値１、値２"
-        messs = title
 
-        Call Exact_msgc("", messs, 1, False, False, z_M_msgb.Exact_mbs, 0, "", "", "", z_M_msgb.clpbn, z_M_msgb.clk)
+        Call Exact_msgc("", title, 1, False, False, z_M_msgb.Exact_mbs, 0, "", "", "", z_M_msgb.clpbn, z_M_msgb.clk)
       
         Exit Sub
 MEET:

@@ -319,10 +319,8 @@ L0:
     End Sub
 
     Private Sub データ表示TS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles データ表示TS.Click
-        Dim sqlexd As String = String.Empty
         ' The row with SSID 100000000 is never shown, and at most 1,000,000 rows are loaded.
-        sqlexd = "select * from TABLE1 where SSID<>100000000 limit 1000000"
-        M_DataAdapter.DataGridView_put_sql(sqlexd)
+        M_DataAdapter.DataGridView_put_sql("select * from TABLE1 where SSID<>100000000 limit 1000000")
         database_acf = True
     End Sub
 

@@ -35,9 +35,7 @@ Partial Class Fm_main
         If Cancel1 Then
             md_count = 0
         Else
-            Dim da2 As Boolean
-            da2 = M_chk.Validation.IsNumeric(vstr)
-            If da2 Then
+            If M_chk.Validation.IsNumeric(vstr) Then
                 md_count = Integer.Parse(vstr)
             Else
                 md_count = 0

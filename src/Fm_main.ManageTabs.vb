@@ -603,7 +603,7 @@ ErrorHandler:
             ' raises and the handler clears the selection; non-numeric text in the CDbl loop does
             ' the same.
             For i As Integer = 0 To 10000
-                If CB_columnw.GetItemText(CB_columnw.Items(i)) = CStr(width_d(CB_column.SelectedIndex)) Then
+                If CB_columnw.GetItemText(CB_columnw.Items(i)) = width_d(CB_column.SelectedIndex) Then
                     CB_columnw.SelectedIndex = i
                     Exit For
                 End If
@@ -678,7 +678,6 @@ ErrorHandler:
 
         On Error GoTo ErrorHandler
 
-        Dim str_x As String = (path_d)
         Dim bit_map1 As New Bitmap(PictureBox1.Width, PictureBox1.Height)
 
         Dim gr As Graphics = Graphics.FromImage(bit_map1)
@@ -690,13 +689,13 @@ ErrorHandler:
         ' 500 by 15 area and keeps the end of the path visible.
         Select Case 2
             Case 1
-                TextRenderer.DrawText(gr, str_x, fnt, New Rectangle(0, 0, 500, 15),
+                TextRenderer.DrawText(gr, path_d, fnt, New Rectangle(0, 0, 500, 15),
                  Color.Blue, TextFormatFlags.EndEllipsis)
             Case 2
-                TextRenderer.DrawText(gr, str_x, fnt, New Rectangle(0, 0, 500, 15),
+                TextRenderer.DrawText(gr, path_d, fnt, New Rectangle(0, 0, 500, 15),
                  Color.Blue, TextFormatFlags.PathEllipsis)
             Case 3
-                TextRenderer.DrawText(gr, str_x, fnt, New Rectangle(0, 0, 500, 15),
+                TextRenderer.DrawText(gr, path_d, fnt, New Rectangle(0, 0, 500, 15),
                  Color.Blue, TextFormatFlags.WordEllipsis)
         End Select
         'リソースを解放する
@@ -715,8 +714,6 @@ ErrorHandler:
 
         On Error GoTo ErrorHandler
 
-        Dim str_x As String = (path_d)
-
         Dim bit_map1 As New Bitmap(PictureBox1.Width, PictureBox1.Height)
 
         Dim gr As Graphics = Graphics.FromImage(bit_map1)
@@ -728,13 +725,13 @@ ErrorHandler:
         ' The same drawing as put_spath1: the constant always picks PathEllipsis.
         Select Case 2
             Case 1
-                TextRenderer.DrawText(gr, str_x, fnt, New Rectangle(0, 0, 500, 15),
+                TextRenderer.DrawText(gr, path_d, fnt, New Rectangle(0, 0, 500, 15),
                  Color.Blue, TextFormatFlags.EndEllipsis)
             Case 2
-                TextRenderer.DrawText(gr, str_x, fnt, New Rectangle(0, 0, 500, 15),
+                TextRenderer.DrawText(gr, path_d, fnt, New Rectangle(0, 0, 500, 15),
                  Color.Blue, TextFormatFlags.PathEllipsis)
             Case 3
-                TextRenderer.DrawText(gr, str_x, fnt, New Rectangle(0, 0, 500, 15),
+                TextRenderer.DrawText(gr, path_d, fnt, New Rectangle(0, 0, 500, 15),
                  Color.Blue, TextFormatFlags.WordEllipsis)
         End Select
         'リソースを解放する
@@ -977,7 +974,7 @@ ErrorHandler:
 
         ' Saved per database and row under the key path_1_row. Example: "C:\x.db" row 3 gives
         ' "C:\x.db_1_3".
-        FM_inifile.put_sql_serch(db_now_path & "_" & "1" & "_" & CStr(ln), de_d1)
+        FM_inifile.put_sql_serch(db_now_path & "_1_" & ln, de_d1)
         Return
 ErrorHandler:
         Debug.Print("Error! ")
@@ -1084,7 +1081,7 @@ ErrorHandler:
         Me.TopMost = False
 
         ' Saved per database and row under the key path_2_row, which get_serch_inid2 reads back.
-        FM_inifile.put_sql_serch(db_now_path & "_2_" & CStr(ln), d_serch_d2(ln, LB_serch.Items(ln)))
+        FM_inifile.put_sql_serch(db_now_path & "_2_" & ln, d_serch_d2(ln, LB_serch.Items(ln)))
         Return
 ErrorHandler:
         Debug.Print("Error! ")

@@ -35,9 +35,9 @@ Partial Public Class Fm_main
     On Error GoTo ErrorHandler
     Call public_ini()
 
-    If System.IO.Directory.Exists(CStr(Application.StartupPath & "\csv")) Then
+    If System.IO.Directory.Exists(Application.StartupPath & "\csv") Then
     Else
-      System.IO.Directory.CreateDirectory(CStr(Application.StartupPath & "\csv"))
+      System.IO.Directory.CreateDirectory(Application.StartupPath & "\csv")
     End If
 
 
@@ -79,9 +79,9 @@ Partial Public Class Fm_main
 
     Call top_ex()
 
-    If System.IO.Directory.Exists(CStr(Application.StartupPath & "\tmp")) Then
+    If System.IO.Directory.Exists(Application.StartupPath & "\tmp") Then
     Else
-      System.IO.Directory.CreateDirectory(CStr(Application.StartupPath & "\tmp"))
+      System.IO.Directory.CreateDirectory(Application.StartupPath & "\tmp")
     End If
 
 

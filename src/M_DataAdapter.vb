@@ -208,8 +208,7 @@ Module M_DataAdapter
             openSDB.Open()
 
             Try
-                Dim sql_c As String = sqlc
-                Dim adapter As New SQLite.SQLiteDataAdapter(sql_c, openSDB)
+                Dim adapter As New SQLite.SQLiteDataAdapter(sqlc, openSDB)
                 Dim ds As New DataSet
                 adapter.Fill(ds, "TABLE1")
                 adapter.Dispose()
