@@ -87,7 +87,7 @@ error1:
         Dim s As String
         Dim cs As Integer
         s = ""
-        For cs = 0 To 28
+        For cs = 0 To field_nm - 1
             s = s & "f_field" & cs.ToString & ","
         Next
 
@@ -105,7 +105,7 @@ error1:
         Dim s As String
         Dim cs As Integer
         s = ""
-        For cs = 1 To 28
+        For cs = 1 To field_nm - 1
             s = s & "f_field" & cs.ToString & ","
         Next
 
@@ -146,7 +146,7 @@ error1:
         s = ""
         ' Index 0, the id, is skipped so inserts leave it to AUTOINCREMENT. field_read must run
         ' first.
-        For cs = 1 To 28
+        For cs = 1 To field_nm - 1
             s = s & FS_table0_fname(cs) & ","
         Next
         data_add_fi = s & FS_table0_fname(cs)
@@ -170,8 +170,8 @@ error1:
         s = ""
         c_s = ""
 
-        For cs = 1 To 29
-            If cs = 29 Then
+        For cs = 1 To field_nm
+            If cs = field_nm Then
                 c_s = ""
             Else
                 c_s = ","
@@ -205,8 +205,8 @@ error1:
         s = ""
         c_s = ""
 
-        For cs = 0 To 29
-            If cs = 29 Then
+        For cs = 0 To field_nm
+            If cs = field_nm Then
                 c_s = ""
             Else
                 c_s = ","
@@ -232,7 +232,7 @@ error1:
         Dim s As String
         Dim cs As Integer
         s = ""
-        For cs = 0 To 28
+        For cs = 0 To field_nm - 1
             s = s & FS_table0_fname(cs) & ","
         Next
 
@@ -247,7 +247,7 @@ error1:
 
         Dim cs As Integer
 
-        ReDim FS_table0_fname(29)
+        ReDim FS_table0_fname(field_nm)
         Dim DR As System.Data.SQLite.SQLiteDataReader
 
         Connection = New System.Data.SQLite.SQLiteConnection("Version=3;Data Source=" & s_path & "\" & S_DB & ";New=False;Compress=True;")
