@@ -57,17 +57,16 @@ catchj:
         Dim st1 As String = ""
         Dim st2 As String = ""
         If CheckBox1.Checked = False Then
-            st1 = "★オートコンプリート機能は無効になっています。" & Chr(13) & Chr(10) & "【～機能を使用する】をチェックして下さい。" & Chr(13) & Chr(10) & Chr(13) & Chr(10)
+            st1 = "★オートコンプリート機能は無効になっています。" & vbCrLf & "【～機能を使用する】をチェックして下さい。" & vbCrLf & vbCrLf
         End If
         If CheckBox2.Checked = True Then
-            st2 = "★オートコンプリート履歴データは固定しています。" & Chr(13) & Chr(10) & "【コンプリートデータを固定する】のチェックを外して下さい。"
+            st2 = "★オートコンプリート履歴データは固定しています。" & vbCrLf & "【コンプリートデータを固定する】のチェックを外して下さい。"
 
         End If
         If CheckBox1.Checked = False Or CheckBox2.Checked Then
-            Exact_msgc("", "【注意】" & Chr(13) & Chr(10) & st1 & st2, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
+            Exact_msgc("", "【注意】" & vbCrLf & st1 & st2, 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
         End If
-        ' The 10000 shown here must match the upper bound checked in Button8_Click.
-        Label3.Text = "(max:" & 10000 & ")"
+        Label3.Text = "(max:" & maxlog_n1 & ")"
         L_gn.Text = gr_n
         Exit Sub
 catchj:
@@ -175,7 +174,7 @@ catchj:
         On Error GoTo catchj
 
         Dim st As String
-        st = "デフォルトに設定に戻して良いですか。" & Chr(13) & Chr(10) & "デフォルトの最大LOG数は【" & 30 & "】です。最大LOG数を現在より小さくすると、古いデータから削除されます。またオプションによりデータをテキスト編集可能です。"
+        st = "デフォルトに設定に戻して良いですか。" & vbCrLf & "デフォルトの最大LOG数は【" & D_RIREKI & "】です。最大LOG数を現在より小さくすると、古いデータから削除されます。またオプションによりデータをテキスト編集可能です。"
 
         Call Exact_msgc("", st, 2, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
         ' A reply of 2 leaves every setting untouched.
@@ -232,7 +231,7 @@ catchj:
         ' This stays False until the value passes the check. Save refuses while it is False, so an
         ' invalid entry can never reach INI_D(1).
         logn_ch = False
-        If n_chk(TextBox1.Text, 5, 10000) = True Then
+        If n_chk(TextBox1.Text, minlog_n, maxlog_n1) = True Then
 
 
             Dim st As String
@@ -245,7 +244,7 @@ catchj:
 
         Else
             set_tmp = TextBox1.Text
-            Call Exact_msgc("", "再入力して下さい。" & Chr(13) & Chr(10) & 5 & "～" & 10000 & "が有効です。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
+            Call Exact_msgc("", "再入力して下さい。" & vbCrLf & minlog_n & "～" & maxlog_n1 & "が有効です。", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
             TextBox1.Text = INI_D(1)
 
             Me.Button8.BackColor = System.Drawing.Color.Red
@@ -254,7 +253,7 @@ catchj:
         End If
         set_tmp = TextBox1.Text
         Me.Button8.BackColor = System.Drawing.Color.Green
-        Call Exact_msgc("", "値は有効です。" & Chr(13) & Chr(10) & "★まだ設定は保存されていません。【設定保存を行って下さい。】", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
+        Call Exact_msgc("", "値は有効です。" & vbCrLf & "★まだ設定は保存されていません。【設定保存を行って下さい。】", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
         logn_ch = True
         Exit Sub
 catchj:
@@ -266,7 +265,7 @@ catchj:
         On Error GoTo catchj
         mnom_ch = False
         ' The history count accepts 1 to 9999.
-        If n_chk(TextBox3.Text, 1, 9999) = True Then
+        If n_chk(TextBox3.Text, minlog_ng, maxlog_n1g) = True Then
 
 
         Else
@@ -279,7 +278,7 @@ catchj:
         End If
         gset_tmp = TextBox3.Text
         Me.Button3.BackColor = System.Drawing.Color.Green
-        Call Exact_msgc("", "値は有効です。" & Chr(13) & Chr(10) & "★まだ設定は保存されていません。【設定保存を行って下さい。】", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
+        Call Exact_msgc("", "値は有効です。" & vbCrLf & "★まだ設定は保存されていません。【設定保存を行って下さい。】", 1, False, False, Exact_mbs, 0, "", "", "", clpbn, clk)
         mnom_ch = True
         Exit Sub
 catchj:
