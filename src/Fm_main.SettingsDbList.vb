@@ -312,8 +312,8 @@ Err_:
             ' Column key is "FD" plus the index padded to three digits: index 5 gives "FD005".
             myC = "FD" & myB.PadLeft(3, "0"c)
 
-            ' 261 sets the width and 262 writes it; the combo boxes and fixed columns are then
-            ' reloaded so they show the new width.
+            ' 261 writes the width and 262 reads the widths back; the combo boxes and fixed columns
+            ' are then reloaded so they show the new width.
             MAIN.SQL_CMD1(261, myC, myD, "", "") '列幅
             MAIN.SQL_CMD1(262, "", "", "", "")   '列幅書き込み
 
